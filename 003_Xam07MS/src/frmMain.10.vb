@@ -77,12 +77,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispFile("PDF", Me.dgResult)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispFile("PDF", Me.dgWel)
                 End If
         End Select
@@ -104,12 +104,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispTxtFile(Me.dgResult, False)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispTxtFile(Me.dgWel, False)
                 End If
 
@@ -306,12 +306,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispWpFile(False, Me.dgResult, False, False)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispWpFile(False, Me.dgWel, False, False)
                 End If
         End Select
@@ -333,12 +333,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispWpFile(True, Me.dgResult, False, False)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispWpFile(True, Me.dgWel, False, False)
                 End If
 
@@ -361,12 +361,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispWpFile(False, Me.dgResult, False, True)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispWpFile(False, Me.dgWel, False, True)
                 End If
         End Select
@@ -388,12 +388,12 @@ Partial Public Class frmMain
 
         Select Case pv_iActiveGrid
             Case tpcNum.dpResults
-                If Me.GetRecordsCount(Me.dgResult) > 0 Then
+                If Me.GetMaxRow(Me.dgResult) > 0 Then
                     Call Me.DispFileInfo(Me.dgResult, False)
                 End If
 
             Case tpcNum.dpWel
-                If Me.GetRecordsCount(Me.dgWel) > 0 Then
+                If Me.GetMaxRow(Me.dgWel) > 0 Then
                     Call Me.DispFileInfo(Me.dgWel, False)
                 End If
         End Select

@@ -44,7 +44,7 @@ Partial Public Class frmMain
         Dim oMyCell As System.Windows.Forms.DataGridCell    '   10.02ADD
         Try
 
-            If Not 1 <= GetRecordsCount(dgResult) Then Exit Sub
+            If Not 1 <= GetMaxRow(dgResult) Then Exit Sub
             oMyHitTestInfo = CType(sender, System.Windows.Forms.DataGrid).HitTest(e.X, e.Y)
             pv_sDropDownRow = CStr(oMyHitTestInfo.Row)
             pv_sDropDownCol = CStr(oMyHitTestInfo.Column)
@@ -52,7 +52,7 @@ Partial Public Class frmMain
             ' previously current row, which is the one unselected.
             oMyCell = dgResult.CurrentCell                 '10.02ADD
             iNowRow = oMyCell.RowNumber                     '10.02ADD
-            iMaxRow = GetRecordsCount(dgResult)
+            iMaxRow = GetMaxRow(dgResult)
 
             '-------------------------------------------------------------
             '   ＳＴ：表示データの校種判定
@@ -169,7 +169,7 @@ Partial Public Class frmMain
         Dim iJKNo As Integer                '   10.02ADD
         Try
             '   データグリッドが空の場合
-            If Not 1 <= GetRecordsCount(dgResult) Then Exit Sub
+            If Not 1 <= GetMaxRow(dgResult) Then Exit Sub
             '-------------------------------------------------------------
             '   ＳＴ：編集結果ペインのチェックボックス対応
             '-------------------------------------------------------------
@@ -216,7 +216,7 @@ Partial Public Class frmMain
     '   ＳＴ：テストトレイへのドラッグ＆ドロップ以降の処理を追加
     Private Sub dgResult_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgResult.MouseMove
         Try
-            If Not 1 <= GetRecordsCount(dgResult) Then Exit Sub
+            If Not 1 <= GetMaxRow(dgResult) Then Exit Sub
             ' Needs both a left press on a data cell and a valid row. Without the row test, CInt
             ' of "-1" would start a drag with no row behind it.
             If pv_bAllowDragDrop And (0 <= CInt(pv_sDropDownRow)) Then
@@ -353,7 +353,7 @@ Partial Public Class frmMain
     Private Sub dgResult_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgResult.DoubleClick
         Dim oMyCell As System.Windows.Forms.DataGridCell    '   10.02ADD
         Try
-            If Not 1 <= GetRecordsCount(dgResult) Then Exit Sub
+            If Not 1 <= GetMaxRow(dgResult) Then Exit Sub
 
             '-------------------------------------------------------------
             '   ＳＴ：編集結果ペインから行がクリックされていないとき、
@@ -844,7 +844,7 @@ Partial Public Class frmMain
             '------------------------------
             ' 初期画面
             '------------------------------
-            If 0 = GetRecordsCount(dgWel) Then
+            If 0 = GetMaxRow(dgWel) Then
                 ' An empty tray disables every tray menu item and returns before any hit test, so
                 ' the tray is not activated by such a click.
                 conMenuTray_TrayDel.Enabled = False                 '*** Ver8.11.5追加  ******
@@ -862,7 +862,7 @@ Partial Public Class frmMain
             ' As in dgResult_MouseDown, this is the row current before the click, and it is the
             ' one unselected.
             iNowRow = dgWel.CurrentCell.RowNumber
-            iMaxRow = GetRecordsCount(dgWel)
+            iMaxRow = GetMaxRow(dgWel)
 
             '************************************************
             '  右クリックの場合

@@ -19,7 +19,7 @@ Partial Public Class frmMain
         Dim hti As System.Windows.Forms.DataGrid.HitTestInfo
 
         Try
-            If 0 = GetRecordsCount(Me.dgWel) Then Exit Sub
+            If 0 = GetMaxRow(Me.dgWel) Then Exit Sub
             hti = CType(sender, DataGrid).HitTest(e.X, e.Y)
             r = hti.Row
             c = hti.Column
@@ -121,8 +121,8 @@ Partial Public Class frmMain
         Me.ActiveControl = txtDummy
         Application.DoEvents()
         Try
-            If GetRecordsCount(Me.dgWel) = 0 Then Exit Sub
-            RowCnt = GetRecordsCount(Me.dgWel)
+            If GetMaxRow(Me.dgWel) = 0 Then Exit Sub
+            RowCnt = GetMaxRow(Me.dgWel)
             i = dgWel.CurrentCell.RowNumber
 
             ' The first row cannot move up.
@@ -148,8 +148,8 @@ Partial Public Class frmMain
         Me.ActiveControl = txtDummy
         Application.DoEvents()
         Try
-            If GetRecordsCount(Me.dgWel) = 0 Then Exit Sub
-            RowCnt = GetRecordsCount(Me.dgWel)
+            If GetMaxRow(Me.dgWel) = 0 Then Exit Sub
+            RowCnt = GetMaxRow(Me.dgWel)
             i = dgWel.CurrentCell.RowNumber
 
             ' The last row, RowCnt - 1, cannot move down.

@@ -99,7 +99,7 @@ Partial Public Class frmMain
         Dim iCount As Integer
         Dim i, j As Integer
         Dim iStart As Integer
-        iCount = Me.GetRecordsCount(dgWel)
+        iCount = Me.GetMaxRow(dgWel)
         If iCount = 0 Then
             MsgBox("作成する問題をテストトレイに追加してください", 48, "エラー")
             Exit Sub
@@ -153,7 +153,7 @@ Partial Public Class frmMain
         Dim oTable1 As DataTable
         Dim i, iCount As Integer
 
-        iCount = Me.GetRecordsCount(dgWel)
+        iCount = Me.GetMaxRow(dgWel)
 
         If iCount < 1 Then
             Exit Sub

@@ -900,6 +900,40 @@ Partial Public Class frmMain
         End Try
     End Sub
     
+    '****************************************************
+    '機能：検索結果の件数と現在行を表示し、先頭行のプレビューを表示する
+    '****************************************************
+    Private Sub ShowRecords()
+        Dim iMaxRow As Integer
+        Try
+            iMaxRow = GetMaxRow(dgResult)
+            lblMaxRecCount.Text = CStr(iMaxRow)
+            If iMaxRow = 0 Then Exit Sub
+            dgResult.CurrentRowIndex = 0
+            dgResult.Select(0)
+            txtRecCount.Text = CStr(dgResult.CurrentCell.RowNumber + 1)
+            ShowCurrentPreview(dgResult)
+        Catch ex As Exception
+            MessageBox.Show("frmMain:ShowRecords：" & CStr(Err.Number) & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    '****************************************************
+    '機能：簡易表示欄(txtKaniHyouji)をプレビュー欄の大きさに合わせる
+    '****************************************************
+    Private Sub ResizePreviewArea()
+        Dim iBottom As Integer
+        If TabCtrPreview.Visible Then
+            iBottom = TabCtrPreview.Top
+        Else
+            iBottom = PanelRightBtm.ClientSize.Height
+        End If
+        btnLockKaniHyouji.Left = PanelRightBtm.ClientSize.Width - btnLockKaniHyouji.Width - 4
+        btnSizeKaniHyouji.Left = btnLockKaniHyouji.Left - btnSizeKaniHyouji.Width
+        txtKaniHyouji.Width = btnLockKaniHyouji.Right - txtKaniHyouji.Left
+        txtKaniHyouji.Height = Math.Max(0, iBottom - txtKaniHyouji.Top - 4)
+    End Sub
+
     Public Function GetMaxRow(ByRef DataGrid As System.Windows.Forms.DataGrid) As Integer
         Dim dsData As System.Data.DataSet
         Dim dtData As System.Data.DataTable

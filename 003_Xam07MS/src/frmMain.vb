@@ -321,6 +321,13 @@ Partial Public Class frmMain
     ''' </summary>
     Private Const pv_ciColumnFileID As Integer = 23
     Private Const pv_ciColumnDaimonID As Integer = 9
+    Private Const ciColumn_LibKbn_Result As Integer = 23
+
+    ' pv_iActiveGrid の値: 検索結果グリッド(dgResult)とテスト問題グリッド(dgWel)
+    Private Enum tpcNum
+        dpResults = 0
+        dpWel = 1
+    End Enum
 
     ''' <summary>
     ''' Kept as a pair because both dgResult and dgWel have rows, so a row number alone does not say

@@ -152,6 +152,7 @@ Partial Module mdlCommon
         Dim sUserName As String             '連絡先　名前
         Dim sUserID As String               '連絡先　ID
         Dim sRegKey As String               'レジストリキー
+        Dim iInitTastuMode As Integer       '0:算用数字のブックマーク　1:漢数字のブックマーク
     End Structure
 #End Region
 

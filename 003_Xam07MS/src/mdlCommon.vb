@@ -20,60 +20,6 @@ Partial Module mdlCommon
     Public Const FORMAT_DATE As String = "yyyy/MM/dd"
     Public Const FORMAT_DATETIME As String = "yyyy/MM/dd HH:mm:ss"
 
-    'Update情報用構造体
-    Structure UPDATE_LOG
-        Dim sVersion As String
-        Dim sDate As String
-        Dim sitem As String
-    End Structure
-
-    'この科目の処理対象年度データ及びUpdateモードやバージョン情報を格納する構造体
-    Structure SUBJECT
-        Dim sSubjectNameJP As String     '科目名（日本語）
-        Dim sSubjectNameEN As String     '科目名（英語）
-        Dim sVersion As String           'Updateバージョン
-        Dim iUpdateMode As Integer       'Webアップデートモード
-
-        Dim s2007 As String
-        Dim s2006 As String
-        Dim s2005 As String
-        Dim s2004 As String
-        Dim s2003 As String
-        Dim s2002 As String
-        Dim s2001 As String
-        Dim s2000 As String
-
-        ''' <summary>
-        ''' These flags choose the years InitSQL puts in its WHERE clause. When all are True, no
-        ''' year filter is applied.
-        ''' </summary>
-        Dim b2007 As Boolean        '2007年度のデータならTrue、さもなくばFalse
-        Dim b2006 As Boolean        '2006年度のデータならTrue、さもなくばFalse
-        Dim b2005 As Boolean        '2005年度のデータならTrue、さもなくばFalse
-        Dim b2004 As Boolean        '2004年度のデータならTrue、さもなくばFalse
-        Dim b2003 As Boolean        '2003年度のデータならTrue、さもなくばFalse
-        Dim b2002 As Boolean        '2002年度のデータならTrue、さもなくばFalse
-        Dim b2001 As Boolean        '2001年度のデータならTrue、さもなくばFalse
-        Dim b2000 As Boolean        '2000年度のデータならTrue、さもなくばFalse
-
-        Dim s_2007 As String
-        Dim s_2006 As String
-        Dim s_2005 As String
-        Dim s_2004 As String
-        Dim s_2003 As String
-        Dim s_2002 As String
-        Dim s_2001 As String
-        Dim s_2000 As String
-
-        Dim i_2007 As String
-        Dim i_2006 As String
-        Dim i_2005 As String
-        Dim i_2004 As String
-        Dim i_2003 As String
-        Dim i_2002 As String
-        Dim i_2001 As String
-        Dim i_2000 As String
-    End Structure
 
 #End Region
 
@@ -309,6 +255,17 @@ Partial Module mdlCommon
                 & ";Jet OLEDB:Database Password=" & DB_PASSWD & ";"
         Return sAns
     End Function
+
+    ''' <summary>
+    '''    インデックスファイル(科目のインストールフォルダの Index.mdb)のパスを設定する
+    ''' </summary>
+    Public Sub SetDBFileName()
+        If Strings.Right(strctMySubject.sInitInstallDir, 1) = "\" Then
+            pb_sIndexFilePath = strctMySubject.sInitInstallDir & "Index.mdb"
+        Else
+            pb_sIndexFilePath = strctMySubject.sInitInstallDir & "\Index.mdb"
+        End If
+    End Sub
 
     Public Function CreateMasterDBConnStr() As String
         Dim sAns As String

@@ -1,0 +1,3 @@
+Public Class frmMakeTestWiz
+    Inherits System.Windows.Forms.Form
+End Class

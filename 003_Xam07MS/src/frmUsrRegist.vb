@@ -1,0 +1,3 @@
+Public Class frmUsrRegist
+    Inherits System.Windows.Forms.Form
+End Class

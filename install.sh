@@ -52,6 +52,6 @@ regkey "$HKLM" "$KEY\\Mathematics\\INFO" "COMPANYNAME=Sample School" "ProductNam
 regkey "$HKCU" "$KEY\\Mathematics" "WpApp=Word" "InstallFlag=1" "DefaultTemplate=B5縦-無地" \
   "IndexSelect=Normal" "Select00=False" "Select01=False" "Select02=False" "Select03=True" \
   "Select04=False" "Select05=False" "Select06=True" "Select07=False" "TestMakeOption=_Auto" \
-  "TestMakeRecord=_Yes" "TestMondaiOrder=0" "TestOutputInfo=1100000" "WebUpdateMode=9" \
+  "TestMakeRecord=_Yes" "TestMondaiOrder=0" "TestOutputInfo=1100000" "WebUpdateMode=3" \
   "WebUpdateFile=10011111" "UserLevel=normal"
 echo "installed in $DIR"

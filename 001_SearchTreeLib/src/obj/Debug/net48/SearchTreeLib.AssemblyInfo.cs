@@ -13,7 +13,7 @@ using System.Reflection;
 [assembly: System.Reflection.AssemblyCompanyAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyConfigurationAttribute("Debug")]
 [assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0")]
-[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+6462fff24bbbd7aa1cfbc8bff99b19684aae6bf5")]
+[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+4601d9a64622dd33dd40af0b8c7d64e45a6abd6e")]
 [assembly: System.Reflection.AssemblyProductAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyTitleAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")]

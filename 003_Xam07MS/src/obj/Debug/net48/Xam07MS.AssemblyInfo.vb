@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+6462fff24bbbd7aa1cfbc8bff99b19684aae6bf5"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+4601d9a64622dd33dd40af0b8c7d64e45a6abd6e"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 

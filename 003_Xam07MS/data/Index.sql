@@ -115,11 +115,11 @@ INSERT INTO BunruiIndex VALUES (5110, '平面ベクトル', '平面ベクトル'
 INSERT INTO BunruiIndex VALUES (5111, '内積', '内積', 1, 5100, 5110);
 
 CREATE TABLE FileIndex (FileID INT PRIMARY KEY, FileNo VARCHAR(10), UnivCode INT, NitteiInfo VARCHAR(50), GakubuInfo VARCHAR(100), GakubuCode VARCHAR(50), NyushiInfo VARCHAR(100));
-INSERT INTO FileIndex VALUES (1001270, 'D001M10', 1, '1/18', '数学Ⅰ・数学A', '', '大学入試センター試験 本試験');
+INSERT INTO FileIndex VALUES (1001270, 'D001M10', 1, '1/18', '本試験', '', '大学入試センター試験 数学Ⅰ・数学A');
 INSERT INTO FileIndex VALUES (1002270, 'D002M10', 2, '2/14 A方式', '理工学部', '@31@32', '慶應義塾大学 一般入試');
 INSERT INTO FileIndex VALUES (1003270, 'D003M10', 3, '2/25 前期', '医学部医学科', '@41', '京都大学 前期日程');
 INSERT INTO FileIndex VALUES (1004270, 'D004M10', 6, '3/12 後期', '理学部数学科', '@31', '埼玉大学 後期日程');
-INSERT INTO FileIndex VALUES (1005240, 'G005M10', 1, '1/21', '数学Ⅱ・数学B', '', '大学入試センター試験 本試験');
+INSERT INTO FileIndex VALUES (1005240, 'G005M10', 1, '1/21', '本試験', '', '大学入試センター試験 数学Ⅱ・数学B');
 INSERT INTO FileIndex VALUES (1006240, 'G006M10', 7, '2/5 B方式', '総合情報学部', '@32', '関西大学 一般入試');
 INSERT INTO FileIndex VALUES (1007240, 'G007M10', 4, '2/25 前期', '都市教養学部 理工系', '@31', '首都大学東京 前期日程');
 INSERT INTO FileIndex VALUES (1008240, 'G008M10', 5, '3/8 C方式', '人間看護学部', '@42', '滋賀県立大学 一般入試');
@@ -158,9 +158,9 @@ INSERT INTO KeyIndex VALUES (3, '面積', '2006/10/03 10:00:00');
 CREATE TABLE TestLogIndex (TestKey INT, TestID INT, Date VARCHAR(20), FileNo VARCHAR(10), NendoCode VARCHAR(10),
   Daigakumei VARCHAR(50), NitteiHoushiki VARCHAR(50), GakubuGakka VARCHAR(100), MondaiNo VARCHAR(10),
   FindItems TEXT, TestMemo TEXT, DaimonNo VARCHAR(10), KousyuName VARCHAR(20), PrefName VARCHAR(20), SetName VARCHAR(50));
-INSERT INTO TestLogIndex VALUES (1, 1, '2006/11/01 09:30:00', 'G005M11', '2006', '大学入試センター', '1/21', '数学Ⅱ・数学B', '1', '>2006年', '積分の計算', 'G005M11', 'センター', '全国', '積分テスト');
+INSERT INTO TestLogIndex VALUES (1, 1, '2006/11/01 09:30:00', 'G005M11', '2006', '大学入試センター', '1/21', '本試験', '1', '>2006年', '積分の計算', 'G005M11', 'センター', '全国', '積分テスト');
 INSERT INTO TestLogIndex VALUES (2, 1, '2006/11/01 09:30:00', 'G007M11', '2006', '首都大学東京', '2/25 前期', '都市教養学部 理工系', '1', '>2006年', '頻出', 'G007M11', '公立', '東京都', '積分テスト');
-INSERT INTO TestLogIndex VALUES (3, 2, '2006/11/05 14:00:00', 'D001M10', '2003', '大学入試センター', '1/18', '数学Ⅰ・数学A', '1', '>2003年', '二次方程式の基本', 'D001M11', 'センター', '全国', '復習テスト');
+INSERT INTO TestLogIndex VALUES (3, 2, '2006/11/05 14:00:00', 'D001M10', '2003', '大学入試センター', '1/18', '本試験', '1', '>2003年', '二次方程式の基本', 'D001M11', 'センター', '全国', '復習テスト');
 
 CREATE VIEW 検索結果表示用クエリ AS SELECT MainIndex.*, FileIndex.FileNo, UnivIndex.UnivName FROM
   MainIndex INNER JOIN FileIndex ON MainIndex.FileID = FileIndex.FileID

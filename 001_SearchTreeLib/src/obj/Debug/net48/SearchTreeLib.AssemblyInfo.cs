@@ -13,7 +13,7 @@ using System.Reflection;
 [assembly: System.Reflection.AssemblyCompanyAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyConfigurationAttribute("Debug")]
 [assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0")]
-[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+1d2c9d87c913204ff7cea197c8633c9de059d73f")]
+[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+4601d9a64622dd33dd40af0b8c7d64e45a6abd6e")]
 [assembly: System.Reflection.AssemblyProductAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyTitleAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")]

@@ -11,7 +11,7 @@ DIR=$(realpath -m "$1")
 CONF=${CONFIGURATION:-Debug}
 SUBJ="$DIR/Mathematics"
 DATA="$HERE/003_Xam07MS/data"
-mkdir -p "$SUBJ" "$DIR/Temp"
+mkdir -p "$SUBJ" "$DIR/Temp" "$DIR/Data2003" "$DIR/Data2006"
 cp -r "$HERE/002_XamMenu2007/src/bin/$CONF/net48/." "$DIR/"
 cp -r "$HERE/003_Xam07MS/src/bin/$CONF/net48/." "$SUBJ/"
 

@@ -18,6 +18,10 @@ Public Module Sandbox
         Directory.CreateDirectory(Root)
         Environment.SetEnvironmentVariable("HOME", Path.Combine(Root, "home"))
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Root, "registry"))
+        ' Mono reads HOME once at start-up; its user registry store is pointed at the new HOME here.
+        GetType(Microsoft.Win32.Registry).Assembly.GetType("Microsoft.Win32.KeyHandler") _
+            .GetField("user_store", BindingFlags.NonPublic Or BindingFlags.Static) _
+            .SetValue(Nothing, Path.Combine(Root, "home", ".mono", "registry"))
         Install()
     End Sub
 

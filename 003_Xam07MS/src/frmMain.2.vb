@@ -15,23 +15,20 @@ Partial Public Class frmMain
         pv_frmStartUp.Refresh()
 
         ' デザイナの Checked 設定が SetKeyWord と SetDaibunruiWord を呼び、DB を検索するため、
-        ' 設定と DB ファイル名を先に読む
+        ' 設定と DB ファイル名を先に読む。旧バージョンのデータフォルダを引き継いだ後は読み直す
+        Call Set_SubjectCode()
+        Call GetOldXamDataDir()
         Call Set_SubjectCode()
         Call SetDBFileName()
 
         'この呼び出しは Windows フォーム デザイナで必要です。
         InitializeComponent()
-
     End Sub
 
 #End Region
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            '旧バージョンのデータフォルダを引き継いだ後、設定を読み直す
-            Call GetOldXamDataDir()
-            Call Set_SubjectCode()
-
             '選択年度のデータフォルダが見つからない場合は参照先を尋ねる
             If Not CheckDataDir() Then
                 Me.Close()

@@ -442,6 +442,9 @@ Partial Public Class frmMain
             ' unseen.
             pv_grdPrevDataBef = Nothing
             pv_iPrevRowBef = 0
+            ' Mono also raises this event while the grid is still unbound (table style added,
+            ' handle created); there is nothing to show then.
+            If dgResult.DataSource Is Nothing Then Exit Sub
 
             txtRecCount.Text = dgResult.CurrentCell.RowNumber + 1
             ShowCurrentPreview(dgResult)

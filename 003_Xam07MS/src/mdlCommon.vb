@@ -317,10 +317,10 @@ Partial Module mdlCommon
                     ' False makes every row start unchecked.
                     dt.Rows.Item(iRowCnt).Item(0) = False
                 Next iRowCnt
+                grdData.SetDataBinding(ds, mdlCommon.DT_MAININDEX)
+
                 '最初のセルを選択されている状態にする
                 grdData.CurrentCell = New DataGridCell(0, 0)
-
-                grdData.SetDataBinding(ds, mdlCommon.DT_MAININDEX)
             End If
 
             'DBのClose処理

@@ -6,23 +6,16 @@ Public Class StartTests
     ' trail at its root, the lists and the history tree filled, and no message.
     <Fact>
     Public Sub MainWindowStartsOnSampleData()
-        Sandbox.Ensure()
-        Using w As New DialogWatcher, f As New frmMain
-            f.Show()
-            Dim until As Date = Now.AddSeconds(2)
-            Do While Now < until
-                Application.DoEvents()
-            Loop
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Assert.Empty(w.Messages)
-            Dim rows As DataTable = CType(f.dgResult.DataSource, DataSet).Tables("t_MainIndex")
-            Assert.Equal(20, rows.Rows.Count)
+            Assert.Equal(20, Sandbox.GridRows(f.dgResult).Rows.Count)
             Assert.Equal("20", f.lblMaxRecCount.Text)
             Assert.Equal(0, mdlCommon.pb_iSearchTreeIndex)
             Assert.True(f.cmbJKKeitou.Items.Count > 0)
             Assert.True(f.cmbJKKanaGyou.Items.Count > 0)
             Assert.True(f.cmbJKchiiki.Items.Count > 0)
             Assert.Equal(3, f.cboFreeWord.Items.Count)
-            Assert.Equal(0, CType(f.dgWel.DataSource, DataSet).Tables(0).Rows.Count)
+            Assert.Equal(0, Sandbox.GridRows(f.dgWel).Rows.Count)
             Assert.True(f.tvHistory.Nodes.Count > 0)
             Assert.True(f.MenuEPreView.Checked And f.MenuESearchCommand.Checked)
         End Using

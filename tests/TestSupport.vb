@@ -42,6 +42,47 @@ Public Module Sandbox
         End Using
     End Sub
 
+    ''' <summary>Creates and shows the main window as the program does, and lets it finish loading.</summary>
+    Public Function OpenMain() As Xam07M_S.frmMain
+        Ensure()
+        Dim f As New Xam07M_S.frmMain
+        f.Show()
+        Pump(1500)
+        Return f
+    End Function
+
+    ''' <summary>Processes window messages for the given time.</summary>
+    Public Sub Pump(ByVal iMilliseconds As Integer)
+        Dim until As Date = Now.AddMilliseconds(iMilliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+    ''' <summary>Calls a handler of the form that no control can raise from a test (LostFocus, mouse).</summary>
+    Public Sub Raise(ByVal f As Form, ByVal sHandler As String, ByVal sender As Object, ByVal e As EventArgs)
+        f.GetType().GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {sender, e})
+    End Sub
+
+    ''' <summary>Runs a query on a database file of the sample install with sqlite3 and returns its output.</summary>
+    Public Function Sql(ByVal sDbFile As String, ByVal sQuery As String) As String
+        Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(InstallDir, "Mathematics", sDbFile) & """ """ & sQuery & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.StandardOutputEncoding = Text.Encoding.UTF8
+        Using p As Process = Process.Start(psi)
+            Dim sOut As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return sOut.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The rows bound to a grid of the main window.</summary>
+    Public Function GridRows(ByVal grid As DataGrid) As DataTable
+        Return CType(grid.DataSource, DataSet).Tables(grid.DataMember)
+    End Function
+
 End Module
 
 ''' <summary>

@@ -1,0 +1,135 @@
+Imports Xam07M_S
+
+' S14-S20: the condition trail, browsing, checking, preview, memo and panes of the main window.
+Public Class MainViewTests
+
+    ' S14: back, back from the second page, forward and a click on a trail column.
+    <Fact>
+    Public Sub BackForwardAndJumpInTheTrail()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.btnJKNendo2006.PerformClick()
+            f.btnJKKousyuKokuritu.PerformClick()
+            Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
+            f.btnJKBack.PerformClick()
+            Assert.Equal(11, Sandbox.GridRows(f.dgResult).Rows.Count)
+            f.btnJKBack2.PerformClick()
+            Assert.Equal(20, Sandbox.GridRows(f.dgResult).Rows.Count)
+            f.btnJKForward.PerformClick()
+            Assert.Equal(1, mdlCommon.pb_iSearchTreeIndex)
+            Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+            Dim col2 As Rectangle = f.grdSearchTree.GetCellBounds(0, 2)
+            Dim header As New MouseEventArgs(MouseButtons.Left, 1, col2.X + 5, 2, 0)
+            Sandbox.Raise(f, "grdSearchTree_MouseDown", f.grdSearchTree, header)
+            Sandbox.Raise(f, "grdSearchTree_MouseUp", f.grdSearchTree, header)
+            Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
+            Assert.Equal("6", f.lblMaxRecCount.Text)
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
+
+    ' S15: both clear buttons return to all records with the trail at its root.
+    <Fact>
+    Public Sub ClearConditions()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.btnJKNendo2006.PerformClick()
+            f.btnClearJoken.PerformClick()
+            Assert.Equal(20, Sandbox.GridRows(f.dgResult).Rows.Count)
+            Assert.Equal(0, mdlCommon.pb_iSearchTreeIndex)
+            f.btnJKNendo2006.PerformClick()
+            f.btnClearJoken2.PerformClick()
+            Assert.Equal(0, mdlCommon.pb_iSearchTreeIndex)
+            Assert.Equal("20", f.lblMaxRecCount.Text)
+        End Using
+    End Sub
+
+    ' S16: the browse buttons move the current row and show its number.
+    <Fact>
+    Public Sub BrowseResults()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.btnNext.PerformClick()
+            Assert.Equal("2", f.txtRecCount.Text)
+            f.btnLast.PerformClick()
+            Assert.Equal("20", f.txtRecCount.Text)
+            f.btnMovePre.PerformClick()
+            Assert.Equal("19", f.txtRecCount.Text)
+            f.btnMoveFirst.PerformClick()
+            Assert.Equal("1", f.txtRecCount.Text)
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
+
+    ' S17: all rows checked and unchecked, and one row by the context menu.
+    <Fact>
+    Public Sub CheckRows()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            Dim rows As DataTable = Sandbox.GridRows(f.dgResult)
+            f.btnAllChecked.PerformClick()
+            Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.True(CBool(r(0))))
+            f.btnAllUnChecked.PerformClick()
+            Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.False(CBool(r(0))))
+            f.dgResult.CurrentRowIndex = 3
+            f.conMenuResult_CheckOn.PerformClick()
+            Assert.True(CBool(rows.Rows(3)(0)))
+            f.conMenuResult_CheckOff.PerformClick()
+            Assert.False(CBool(rows.Rows(3)(0)))
+        End Using
+    End Sub
+
+    ' S18: the preview shows the current row's schedule, faculty, difficulty, format, categories,
+    ' memo, remark and short text.
+    <Fact>
+    Public Sub PreviewOfCurrentRow()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.dgResult.CurrentRowIndex = 3
+            Sandbox.Pump(200)
+            Assert.Equal("2/14 A方式", f.txtNittei.Text)
+            Assert.Equal("理工学部", f.txtGakubu.Text)
+            Assert.Equal("接線", f.txtBunrui1.Text)
+            Assert.Equal("微分の応用", f.txtMemo.Text)
+            Assert.Equal("授業で使用", f.txtBikou.Text)
+            Assert.Equal("曲線 y=x^3 の接線の方程式を求めよ。", f.txtKaniHyouji.Text)
+            Assert.False(String.IsNullOrEmpty(f.txtNanido.Text))
+            Assert.False(String.IsNullOrEmpty(f.txtKaitoHousiki.Text))
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
+
+    ' S19: an unlocked memo is saved on LostFocus into the index, the master database and the grid.
+    <Fact>
+    Public Sub MemoIsSavedInBothDatabases()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.dgResult.CurrentRowIndex = 1
+            Sandbox.Pump(200)
+            f.btnLockMemo.PerformClick()
+            f.txtMemo.Text = "確率の基本"
+            Sandbox.Raise(f, "txtMemo_LostFocus", f.txtMemo, EventArgs.Empty)
+            Assert.Equal("確率の基本", Sandbox.Sql("Index.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
+            Assert.Equal("確率の基本", Sandbox.Sql("Index_Master.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
+            Assert.Equal("確率の基本", Sandbox.GridRows(f.dgResult).Rows(1)(20))
+            Assert.Empty(w.Messages)
+        End Using
+        Sandbox.Install()
+    End Sub
+
+    ' S20: the preview and search panes hide and show again, and the short text grows.
+    <Fact>
+    Public Sub PanesHideAndShow()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.btnPreviewControl.PerformClick()
+            Assert.False(f.PanelRight.Visible Or f.MenuEPreView.Checked)
+            f.MenuEPreView.PerformClick()
+            Assert.True(f.PanelRight.Visible And f.MenuEPreView.Checked)
+            f.btnHistoryControl.PerformClick()
+            Assert.False(f.PanelLeftTop.Visible Or f.MenuESearchCommand.Checked)
+            f.MenuESearchCommand.PerformClick()
+            Assert.True(f.PanelLeftTop.Visible)
+            Dim iHeight As Integer = f.txtKaniHyouji.Height
+            f.btnSizeKaniHyouji.PerformClick()
+            Assert.Equal(f.TabCtrPreview.Visible, f.txtKaniHyouji.Height < iHeight)
+            Sandbox.Raise(f, "txtKaniHyouji_DoubleClick", f.txtKaniHyouji, EventArgs.Empty)
+            Assert.Equal(iHeight, f.txtKaniHyouji.Height)
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
+
+End Class

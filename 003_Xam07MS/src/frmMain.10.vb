@@ -38,7 +38,7 @@ Partial Public Class frmMain
     '//  Remarks         :
     '//  History         :2005.11.XX Created
     '//*********************************************************
-    Private Sub btnListenSound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnListenSound.Click
+    Private Sub btnListenSound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnListenSound.Click, MenuEOpenSound.Click
         ' Focus is moved off the grid and pending messages are processed before the file is
         ' opened.
         Me.ActiveControl = Me.txtDummy
@@ -69,7 +69,7 @@ Partial Public Class frmMain
     '//  Remarks         :
     '//  History         :2005.11.XX Created
     '//*********************************************************
-    Private Sub btnDispPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispPDF.Click
+    Private Sub btnDispPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispPDF.Click, MenuEEditPDF.Click
         Me.ActiveControl = txtDummy
         Application.DoEvents()
 
@@ -96,7 +96,7 @@ Partial Public Class frmMain
     '//  Remarks         :
     '//  History         :2005.11.XX Created
     '//*********************************************************
-    Private Sub btnDispText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispText.Click
+    Private Sub btnDispText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispText.Click, MenuEEditText.Click
         Me.ActiveControl = txtDummy
         Application.DoEvents()
 
@@ -325,7 +325,7 @@ Partial Public Class frmMain
     '//  Remarks         :
     '//  History         :2005.11.XX Created
     '//*********************************************************
-    Private Sub btnDispWpAppAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispWpAppAll.Click
+    Private Sub btnDispWpAppAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDispWpAppAll.Click, MenuEEditDoc.Click
         Me.ActiveControl = txtDummy
         Application.DoEvents()
 

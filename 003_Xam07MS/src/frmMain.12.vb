@@ -405,7 +405,7 @@ Partial Public Class frmMain
     '               ：08.08.12　：結果ペイン追加により修正
     '               : 2010.01.09 他スレッドから操作できないコントロールは、マルチスレッドから操作できない
     '**********************************************************************************
-    Private Sub btnPutTray_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPutTray.Click
+    Private Sub btnPutTray_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPutTray.Click, MenuTAddTest.Click
 
         PlaySound("Click4.wav")
         PutTray_All()

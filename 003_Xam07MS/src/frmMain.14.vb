@@ -374,7 +374,7 @@ Partial Public Class frmMain
         Return sReturn
     End Function
 
-    Private Sub MenuTOption_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuTOption_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuTOption.Click
         Dim ofrmOption As New frmOption()
 
         ofrmOption.ShowDialog()
@@ -486,7 +486,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
         Call ZenbunKensaku()
     End Sub
 

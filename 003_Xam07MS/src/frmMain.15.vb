@@ -453,7 +453,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKNendo2004_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKNendo2004_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKNendo2004.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：年度検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -474,7 +474,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKNendo2003_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKNendo2003_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKNendo2003.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：年度検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -494,7 +494,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnJKNendo2002_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKNendo2002_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKNendo2002.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：年度検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -513,7 +513,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKNendo2001_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKNendo2001_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKNendo2001.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：年度検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -592,7 +592,7 @@ Partial Public Class frmMain
         End Try
     End Function
 
-    Private Sub btnJKKousyuSiritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKousyuSiritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKousyuSiritu.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：高校種類検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -611,7 +611,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKKousyuCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKousyuCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKousyuCenter.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：高校種類検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -630,7 +630,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKKousyuKokuritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKousyuKokuritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKousyuKokuritu.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：高校種類検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -649,7 +649,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKKousyuKouritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKousyuKouritu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKousyuKouritu.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：高校種類検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -713,7 +713,7 @@ Partial Public Class frmMain
         End Try
     End Function
 
-    Private Sub btnJKHensyuAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKHensyuAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKHensyuAri.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：編集有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -734,7 +734,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKHensyuNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKHensyuNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKHensyuNasi.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：編集有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -799,7 +799,7 @@ Partial Public Class frmMain
         End Try
     End Function
 
-    Private Sub btnJKKaitouAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKaitouAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKaitouAri.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：解答有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -818,7 +818,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKKaitouNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKKaitouNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKKaitouNasi.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：解答有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -878,7 +878,7 @@ Partial Public Class frmMain
         End Try
     End Function
 
-    Private Sub btnJKMemoAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKMemoAri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKMemoAri.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：ユーザーメモ有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索
@@ -897,7 +897,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnJKMemoNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnJKMemoNasi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJKMemoNasi.Click
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '　処理概要   ：ユーザーメモ有無検索クリック時処理
         '     変更履歴 ： 2003.01.16  FreeWordキーワード検索

@@ -64,6 +64,185 @@ Partial Public Class frmMain
         oFormVersion.ShowDialog()
     End Sub
 
+    Private Sub MenuTWebUpdate_Click(ByVal sender As System.Object, _
+                                     ByVal e As System.EventArgs) Handles MenuTWebUpdate.Click
+        'ツール(Webアップデート)：オプションの更新タブと同じキー登録の確認の後、実行日時を記録する
+        ' 起動時の自動チェック(IsWebUpdateExecute)で更新日になった時もここを呼ぶ。
+        If Trim(strctMySubject.sUserID) = "" OrElse Trim(strctMySubject.sRegKey) = "" _
+                OrElse mdlKeygen.Generate(strctMySubject.sUserID) <> strctMySubject.sRegKey Then
+            MessageBox.Show("キー登録が必要です。", "メッセージ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+        RecordWebUpdateTime()
+    End Sub
+
+    Private Sub MenuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuExit.Click
+        'ファイル(終了)
+        Me.Close()
+    End Sub
+
+    Private Sub MenuTHistoryExp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTHistoryExp.Click
+        'ツール(履歴のエクスポート)
+        Dim sRet As String
+        SaveFileDialog1.Filter = "CSVファイル (*.csv)|*.csv"
+        SaveFileDialog1.FileName = ""
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        sRet = Export_His_CSV(SaveFileDialog1.FileName)
+        If sRet <> "" Then MessageBox.Show(sRet, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
+    Private Sub MenuTHistoryInp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTHistoryInp.Click
+        'ツール(履歴のインポート)
+        Dim sRet As String
+        OpenFileDialog1.Filter = "CSVファイル (*.csv)|*.csv"
+        OpenFileDialog1.FileName = ""
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        sRet = Inport_His_CSV(OpenFileDialog1.FileName)
+        If sRet <> "" Then MessageBox.Show(sRet, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        SetHistoryTree()
+    End Sub
+
+    Private Sub MenuTResultExp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTResultExp.Click
+        'ツール(検索結果のエクスポート)：チェック列を除く全列を履歴と同じ文字コードのCSVに書く
+        Dim oDataTable As DataTable
+        Dim oRow As DataRow
+        Dim SW As StreamWriter
+        Dim i As Integer
+        Try
+            oDataTable = CType(dgResult.DataSource, DataSet).Tables(dgResult.DataMember)
+            If oDataTable.Rows.Count > 1000 Then
+                MessageBox.Show(pb_csMsg_23, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            SaveFileDialog1.Filter = "CSVファイル (*.csv)|*.csv"
+            SaveFileDialog1.FileName = ""
+            If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+
+            Dim sItems(oDataTable.Columns.Count - 2) As String
+            SW = New StreamWriter(SaveFileDialog1.FileName, False, System.Text.Encoding.Default)
+            For i = 1 To oDataTable.Columns.Count - 1
+                sItems(i - 1) = oDataTable.Columns(i).ColumnName
+            Next
+            SW.WriteLine(String.Join(",", sItems))
+            For Each oRow In oDataTable.Rows
+                For i = 1 To oDataTable.Columns.Count - 1
+                    sItems(i - 1) = """" & oRow(i).ToString() & """"
+                Next
+                SW.WriteLine(String.Join(",", sItems))
+            Next
+            SW.Close()
+        Catch ex As Exception
+            MessageBox.Show("(MenuTResultExp_Click)エラー番号：" & Err.Number & vbCrLf & Err.Description, "エラー")
+        End Try
+    End Sub
+
+    Private Sub MenuFOpenPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFOpenPDF.Click
+        OpenMenuFile(GetNewestDataDir() & "\PDF\", "PDFファイル (*.pdf)|*.pdf", "")
+    End Sub
+
+    Private Sub MenuFOpenWord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFOpenWord.Click
+        OpenMenuFile(GetNewestDataDir() & "\Word\", "Wordファイル (*.doc)|*.doc", "Word")
+    End Sub
+
+    Private Sub MenuFOpenIchitaro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFOpenIchitaro.Click
+        OpenMenuFile(GetNewestDataDir() & "\Ichitaro\", "一太郎ファイル (*.jtd)|*.jtd", "Ichitaro")
+    End Sub
+
+    Private Sub MenuFOpenText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFOpenText.Click
+        OpenMenuFile(GetNewestDataDir() & "\TXT\", "テキストファイル (*.txt)|*.txt", "")
+    End Sub
+
+    Private Sub MenuFOpenLib_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFOpenLib.Click
+        'ライブラリ(テンプレート)はワープロ設定のアプリケーションで開く
+        If strctMySubject.sInitWpApp.ToLower = "word" Then
+            OpenMenuFile(strctMySubject.sInitTempDir & "\Word\", "Wordテンプレート (*.dot)|*.dot", "Word")
+        Else
+            OpenMenuFile(strctMySubject.sInitTempDir & "\Ichitaro\", "一太郎テンプレート (*.jtt)|*.jtt", "Ichitaro")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' セットアップされている最新年度のデータフォルダ（無ければ ""）
+    ''' </summary>
+    Private Function GetNewestDataDir() As String
+        Dim i As Integer
+        For i = 7 To 0 Step -1
+            If Trim(strctMySubject.sDataDir(i)) <> "" Then Return strctMySubject.sDataDir(i)
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' ファイルを選ばせて開く。sApp が "Word" なら Word、"Ichitaro" なら一太郎、"" なら関連付けで開く。
+    ''' </summary>
+    Private Sub OpenMenuFile(ByVal sInitDir As String, ByVal sFilter As String, ByVal sApp As String)
+        Dim wkApp As Object
+        Try
+            OpenFileDialog1.InitialDirectory = sInitDir
+            OpenFileDialog1.Filter = sFilter
+            OpenFileDialog1.FileName = ""
+            If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+            If sApp = "" Then
+                Process.Start(OpenFileDialog1.FileName)
+                Exit Sub
+            ElseIf sApp = "Word" Then
+                wkApp = CreateObject("Word.Application")
+                wkApp.Documents.Open(OpenFileDialog1.FileName)
+            Else
+                wkApp = CreateObject("JXW.Application")
+                wkApp.Documents.Open(OpenFileDialog1.FileName, , , , , , , 3)
+            End If
+            wkApp.Visible = True
+            wkApp = Nothing
+        Catch ex As Exception
+            MessageBox.Show("(OpenMenuFile)エラー番号：" & Err.Number & vbCrLf & Err.Description, "エラー")
+        End Try
+    End Sub
+
+    Private Sub MenuTInstData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTInstData.Click
+        'ツール(問題データのインストール)：メニューのインストールボタンと同じコピーツールを起動する
+        Try
+            Process.Start(strctMySubject.sInstallDirMain & "\XamCopyTool.exe")
+        Catch ex As Exception
+            MessageBox.Show("コピーツールが見つかりません", "エラー")
+        End Try
+    End Sub
+
+    Private Sub MenuHAtFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHAtFirst.Click
+        StartHelpFile(strctMySubject.sInstallDirMain & "HtmlFiles\index.htm", "ファイル(index.htm)が見つかりません")
+    End Sub
+
+    Private Sub MenuHTut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHTut.Click
+        StartHelpFile(strctMySubject.sInstallDirMain & "HtmlFiles\tutorial\index.htm", "ファイル(index.htm)が見つかりません")
+    End Sub
+
+    Private Sub MenuHPDFManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHPDFManual.Click
+        StartHelpFile(strctMySubject.sInstallDirMain & "\ManualXam07.pdf", "マニュアルファイル(ManualXam07.pdf)が見つかりません")
+    End Sub
+
+    Private Sub MenuHSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHSupport.Click
+        StartHelpFile("https://www.xam-support.example/", "")
+    End Sub
+
+    Private Sub MenuHUserPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHUserPage.Click
+        StartHelpFile(URL_INFO, "")
+    End Sub
+
+    ''' <summary>
+    ''' ヘルプのファイル・ページを開く。sMsg はファイルが無い時のメッセージ（URLは ""）。
+    ''' </summary>
+    Private Sub StartHelpFile(ByVal sFile As String, ByVal sMsg As String)
+        Try
+            If sMsg <> "" AndAlso Dir(sFile) = "" Then
+                MsgBox(sMsg)
+                Exit Sub
+            End If
+            Process.Start(sFile)
+        Catch ex As Exception
+            MessageBox.Show("エラー番号：" & Err.Number & vbCrLf & Err.Description, "エラー")
+        End Try
+    End Sub
+
     Private Sub DelFocus()
         'フォーカスをはずす
         txtDummy.Focus()
@@ -200,7 +379,7 @@ Partial Public Class frmMain
         ControlHistory()
     End Sub
 
-    Private Sub MenuEPreView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuEPreView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEPreView.Click
         ControlPreview()
 
     End Sub

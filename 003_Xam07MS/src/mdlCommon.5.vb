@@ -65,8 +65,8 @@ Partial Module mdlCommon
             Else
                 ' These values go under the INFO subkey. The inherited DataDir values below are
                 ' written one level up, directly under the subject key.
-                SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN & "\INFO", "USERID", sUserID)
-                SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN & "\INFO", "REGKEY", sKey)
+                SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN & "\INFO", "USERID", sUserID)
+                SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN & "\INFO", "REGKEY", sKey)
             End If
             ' An empty string means both values were accepted. A failed registry write is reported
             ' by SetRegValue's own message box and never reaches this return value, which stays
@@ -90,15 +90,15 @@ Partial Module mdlCommon
                 ' The InstallDir chain only decides whether to ask at all. Whichever edition
                 ' answered first, the copy below still reads DataDir values from all five
                 ' editions.
-                objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2002\" & strctMySubject.sSubjectNameEN, "InstallDir")
+                objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2002 & "\" & strctMySubject.sSubjectNameEN, "InstallDir")
                 If IsNothing(objReg) Then
-                    objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2003\" & strctMySubject.sSubjectNameEN, "InstallDir")
+                    objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2003 & "\" & strctMySubject.sSubjectNameEN, "InstallDir")
                     If IsNothing(objReg) Then
-                        objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "InstallDir")
+                        objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "InstallDir")
                         If IsNothing(objReg) Then
-                            objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "InstallDir")
+                            objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "InstallDir")
                             If IsNothing(objReg) Then
-                                objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "InstallDir")
+                                objReg = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "InstallDir")
                                 ' None of the five editions has an InstallDir for this subject, so
                                 ' the method returns silently without asking.
                                 If IsNothing(objReg) Then
@@ -121,194 +121,194 @@ Partial Module mdlCommon
                 Dim objTmp As Object
                 Dim sTmp As String
 
-                'SOFTWARE\JC_EDU\XAM2002\
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2002\" & strctMySubject.sSubjectNameEN, "DataDir00")
+                'SOFTWARE\LANRILOR\XAM2002\
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2002 & "\" & strctMySubject.sSubjectNameEN, "DataDir00")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
                         ' Only paths that exist as folders on this machine are carried over. A
                         ' SetRegValue failure shows its own message and the copy goes on with the
                         ' next value.
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2002\" & strctMySubject.sSubjectNameEN, "DataDir01")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2002 & "\" & strctMySubject.sSubjectNameEN, "DataDir01")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2002\" & strctMySubject.sSubjectNameEN, "DataDir02")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2002 & "\" & strctMySubject.sSubjectNameEN, "DataDir02")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
-                    End If
-                End If
-
-                'SOFTWARE\JC_EDU\XAM2003\
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2003\" & strctMySubject.sSubjectNameEN, "DataDir00")
-                If Not IsNothing(objTmp) Then
-                    sTmp = CStr(objTmp)
-                    If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
-                    End If
-                End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2003\" & strctMySubject.sSubjectNameEN, "DataDir01")
-                If Not IsNothing(objTmp) Then
-                    sTmp = CStr(objTmp)
-                    If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
-                    End If
-                End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2003\" & strctMySubject.sSubjectNameEN, "DataDir02")
-                If Not IsNothing(objTmp) Then
-                    sTmp = CStr(objTmp)
-                    If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
-                    End If
-                End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2003\" & strctMySubject.sSubjectNameEN, "DataDir03")
-                If Not IsNothing(objTmp) Then
-                    sTmp = CStr(objTmp)
-                    If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
                     End If
                 End If
 
-                'SOFTWARE\JC_EDU\XAM2004\
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "DataDir00")
+                'SOFTWARE\LANRILOR\XAM2003\
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2003 & "\" & strctMySubject.sSubjectNameEN, "DataDir00")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "DataDir01")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2003 & "\" & strctMySubject.sSubjectNameEN, "DataDir01")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "DataDir02")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2003 & "\" & strctMySubject.sSubjectNameEN, "DataDir02")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "DataDir03")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2003 & "\" & strctMySubject.sSubjectNameEN, "DataDir03")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
-                    End If
-                End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2004\" & strctMySubject.sSubjectNameEN, "DataDir04")
-                If Not IsNothing(objTmp) Then
-                    sTmp = CStr(objTmp)
-                    If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
                     End If
                 End If
 
-                'SOFTWARE\JC_EDU\XAM2005\
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir00")
+                'SOFTWARE\LANRILOR\XAM2004\
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "DataDir00")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir01")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "DataDir01")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir02")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "DataDir02")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir03")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "DataDir03")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir04")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2004 & "\" & strctMySubject.sSubjectNameEN, "DataDir04")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
+                    End If
+                End If
+
+                'SOFTWARE\LANRILOR\XAM2005\
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir00")
+                If Not IsNothing(objTmp) Then
+                    sTmp = CStr(objTmp)
+                    If System.IO.Directory.Exists(sTmp) Then
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
+                    End If
+                End If
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir01")
+                If Not IsNothing(objTmp) Then
+                    sTmp = CStr(objTmp)
+                    If System.IO.Directory.Exists(sTmp) Then
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
+                    End If
+                End If
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir02")
+                If Not IsNothing(objTmp) Then
+                    sTmp = CStr(objTmp)
+                    If System.IO.Directory.Exists(sTmp) Then
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
+                    End If
+                End If
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir03")
+                If Not IsNothing(objTmp) Then
+                    sTmp = CStr(objTmp)
+                    If System.IO.Directory.Exists(sTmp) Then
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
+                    End If
+                End If
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir04")
+                If Not IsNothing(objTmp) Then
+                    sTmp = CStr(objTmp)
+                    If System.IO.Directory.Exists(sTmp) Then
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
                     End If
                 End If
                 ' DataDir05 exists only from XAM2005 on, and DataDir06 only in XAM2006. Each
                 ' edition has one more slot than the one before, starting with 00 to 02 in
                 ' XAM2002.
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2005\" & strctMySubject.sSubjectNameEN, "DataDir05")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2005 & "\" & strctMySubject.sSubjectNameEN, "DataDir05")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir05", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir05", sTmp)
                     End If
                 End If
 
-                'SOFTWARE\JC_EDU\XAM2006\
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir00")
+                'SOFTWARE\LANRILOR\XAM2006\
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir00")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir00", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir01")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir01")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir01", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir02")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir02")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir02", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir03")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir03")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir03", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir04")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir04")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir04", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir05")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir05")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir05", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir05", sTmp)
                     End If
                 End If
-                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2006\" & strctMySubject.sSubjectNameEN, "DataDir06")
+                objTmp = GetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath_2006 & "\" & strctMySubject.sSubjectNameEN, "DataDir06")
                 If Not IsNothing(objTmp) Then
                     sTmp = CStr(objTmp)
                     If System.IO.Directory.Exists(sTmp) Then
-                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, "SOFTWARE\JC_EDU\XAM2007\" & strctMySubject.sSubjectNameEN, "DataDir06", sTmp)
+                        SetRegValue(pv_csHKEY_LOCAL_MACHINE, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "DataDir06", sTmp)
                     End If
                 End If
 

@@ -13,7 +13,7 @@ using System.Reflection;
 [assembly: System.Reflection.AssemblyCompanyAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyConfigurationAttribute("Debug")]
 [assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0")]
-[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+1d2c9d87c913204ff7cea197c8633c9de059d73f")]
+[assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+6462fff24bbbd7aa1cfbc8bff99b19684aae6bf5")]
 [assembly: System.Reflection.AssemblyProductAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyTitleAttribute("SearchTreeLib")]
 [assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")]

@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+1d2c9d87c913204ff7cea197c8633c9de059d73f"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+6462fff24bbbd7aa1cfbc8bff99b19684aae6bf5"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("Xam07M_S"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 

@@ -31,9 +31,11 @@ Public Class MenuItemTests
     End Function
 
     Private Shared Function Leaves(ByVal nodes As TreeNodeCollection) As Integer
+        Dim iCount As Integer
         For Each n As TreeNode In nodes
-            Leaves += If(n.Nodes.Count = 0, 1, Leaves(n.Nodes))
+            iCount += If(n.Nodes.Count = 0, 1, Leaves(n.Nodes))
         Next
+        Return iCount
     End Function
 
     ' S36, S37: the history exported to CSV imports back into the history tree as new sets.

@@ -22,7 +22,11 @@ Friend Module RegMenuSupport
     Public Function Ctl(Of T)(ByVal o As Object, ByVal sName As String) As T
         Dim p As PropertyInfo = o.GetType().GetProperty(sName, BF)
         If p IsNot Nothing Then Return CType(p.GetValue(o), T)
-        Return CType(o.GetType().GetField(sName, BF).GetValue(o), T)
+        Dim oType As Type = o.GetType()
+        Do While oType.GetField(sName, BF) Is Nothing
+            oType = oType.BaseType
+        Loop
+        Return CType(oType.GetField(sName, BF).GetValue(o), T)
     End Function
 
     Public Function CallCommon(ByVal sName As String, ByVal ParamArray args() As Object) As Object

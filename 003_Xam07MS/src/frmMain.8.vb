@@ -72,7 +72,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnMakeTest_Click(ByVal sender As System.Object, _
-                                  ByVal e As System.EventArgs) Handles btnMakeTest.Click
+                                  ByVal e As System.EventArgs) Handles btnMakeTest.Click, MenuTMakeTest.Click
         'テスト作成ボタン処理（複数）
         Call PlaySound("Type.wav")
 

@@ -185,16 +185,16 @@ Public Class frmMakeTestWiz
             bAnswer = (n Mod 2 = 1)
             If pv_sFiles(i) = "" Then Continue For
 
-            'コピーする範囲のブックマーク
+            'コピーする範囲のブックマーク（Nothing は無し：ジャンプが失敗して次の候補か文末へ）
             If GetYearByFileName(pb_sTblLinkData(i, 20)) >= 2004 Then
                 If bAnswer Then
                     sStart = pv_csBookMard_2004(1)
-                    sEnd1 = ""
+                    sEnd1 = Nothing
                 Else
                     sStart = pv_csBookMard_2004(0)
                     sEnd1 = pv_csBookMard_2004(1)
                 End If
-                sEnd2 = ""
+                sEnd2 = Nothing
             Else
                 If strctMySubject.iInitTastuMode Then
                     sDocMark = pv_csBookMarkDocJ
@@ -206,11 +206,11 @@ Public Class frmMakeTestWiz
                 ' 次の問題のブックマークまで。最後の問題は最初の解答（解答は【解答】か文末）まで
                 If bAnswer Then
                     sStart = sAnsMark(pv_iDaimonIDs(i) - 1)
-                    sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sAnsMark), sAnsMark(pv_iDaimonIDs(i)), "")
+                    sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sAnsMark), sAnsMark(pv_iDaimonIDs(i)), Nothing)
                     sEnd2 = pv_csBookMard_2004(1)
                 Else
                     sStart = sDocMark(pv_iDaimonIDs(i) - 1)
-                    sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sDocMark), sDocMark(pv_iDaimonIDs(i)), "")
+                    sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sDocMark), sDocMark(pv_iDaimonIDs(i)), Nothing)
                     sEnd2 = sAnsMark(0)
                 End If
             End If

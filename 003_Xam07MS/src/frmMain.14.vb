@@ -374,7 +374,7 @@ Partial Public Class frmMain
         Return sReturn
     End Function
 
-    Private Sub MenuTOption_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuTOption_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuTOption.Click
         Dim ofrmOption As New frmOption()
 
         ofrmOption.ShowDialog()

@@ -540,7 +540,7 @@ Partial Public Class frmOption
 			MsgBox("検索対象とする年度が選択されていません。" & vbCrLf & _
 				   "いずれかの年度にチェックを入れてください。", 48, "エラー")
 			' Switch to the tab holding the year checkboxes so the user sees what is missing.
-			TabControl1.SelectedIndex = 3
+			TabControl1.SelectedIndex = 1
 			Exit Sub
 		End If
 

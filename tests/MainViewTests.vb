@@ -19,8 +19,8 @@ Public Class MainViewTests
             Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
             Dim col2 As Rectangle = f.grdSearchTree.GetCellBounds(0, 2)
             Dim header As New MouseEventArgs(MouseButtons.Left, 1, col2.X + 5, 2, 0)
-            Sandbox.Raise(f, "grdSearchTree_MouseDown", f.grdSearchTree, header)
-            Sandbox.Raise(f, "grdSearchTree_MouseUp", f.grdSearchTree, header)
+            Run(f, "grdSearchTree_MouseDown", f.grdSearchTree, header)
+            Run(f, "grdSearchTree_MouseUp", f.grdSearchTree, header)
             Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
             Assert.Equal("6", f.lblMaxRecCount.Text)
             Assert.Empty(w.Messages)
@@ -102,7 +102,7 @@ Public Class MainViewTests
             Sandbox.Pump(200)
             f.btnLockMemo.PerformClick()
             f.txtMemo.Text = "確率の基本"
-            Sandbox.Raise(f, "txtMemo_LostFocus", f.txtMemo, EventArgs.Empty)
+            Run(f, "txtMemo_LostFocus", f.txtMemo, EventArgs.Empty)
             Assert.Equal("確率の基本", Sandbox.Sql("Index.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
             Assert.Equal("確率の基本", Sandbox.Sql("Index_Master.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
             Assert.Equal("確率の基本", Sandbox.GridRows(f.dgResult).Rows(1)(20))
@@ -126,7 +126,7 @@ Public Class MainViewTests
             Dim iHeight As Integer = f.txtKaniHyouji.Height
             f.btnSizeKaniHyouji.PerformClick()
             Assert.Equal(f.TabCtrPreview.Visible, f.txtKaniHyouji.Height < iHeight)
-            Sandbox.Raise(f, "txtKaniHyouji_DoubleClick", f.txtKaniHyouji, EventArgs.Empty)
+            Run(f, "txtKaniHyouji_DoubleClick", f.txtKaniHyouji, EventArgs.Empty)
             Assert.Equal(iHeight, f.txtKaniHyouji.Height)
             Assert.Empty(w.Messages)
         End Using

@@ -2,44 +2,6 @@ Imports System.Reflection
 Imports Microsoft.Win32
 Imports Xam07M_S
 
-''' <summary>
-''' Starts the mathematics program's main window on the sample install and reaches its members
-''' (controls, mdlCommon) by name.
-''' </summary>
-Friend Module RegMenuSupport
-
-    Public Const BF As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
-    Public ReadOnly Common As Type = GetType(frmMain).Assembly.GetType("Xam07M_S.mdlCommon")
-
-    Public Function StartMain() As frmMain
-        Sandbox.Ensure()
-        Dim f As New frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    Public Function Ctl(Of T)(ByVal o As Object, ByVal sName As String) As T
-        Dim p As PropertyInfo = o.GetType().GetProperty(sName, BF)
-        If p IsNot Nothing Then Return CType(p.GetValue(o), T)
-        Dim oType As Type = o.GetType()
-        Do While oType.GetField(sName, BF) Is Nothing
-            oType = oType.BaseType
-        Loop
-        Return CType(oType.GetField(sName, BF).GetValue(o), T)
-    End Function
-
-    Public Function CallCommon(ByVal sName As String, ByVal ParamArray args() As Object) As Object
-        Return Common.GetMethod(sName, BF).Invoke(Nothing, args)
-    End Function
-
-    Public Function Subject(ByVal sField As String) As Object
-        Dim s As Object = Common.GetField("strctMySubject", BF).GetValue(Nothing)
-        Return s.GetType().GetField(sField, BF).GetValue(s)
-    End Function
-
-End Module
-
 Public Class RegistTests
 
     ' S40: Help > キー登録 stores the ID and key where ReadRegistry reads them; an empty key is refused.

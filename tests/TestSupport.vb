@@ -60,11 +60,6 @@ Public Module Sandbox
         Loop While Now < until
     End Sub
 
-    ''' <summary>Calls a handler of the form that no control can raise from a test (LostFocus, mouse).</summary>
-    Public Sub Raise(ByVal f As Form, ByVal sHandler As String, ByVal sender As Object, ByVal e As EventArgs)
-        f.GetType().GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {sender, e})
-    End Sub
-
     ''' <summary>Runs a query on a database file of the sample install with sqlite3 and returns its output.</summary>
     Public Function Sql(ByVal sDbFile As String, ByVal sQuery As String) As String
         Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(InstallDir, "Mathematics", sDbFile) & """ """ & sQuery & """")
@@ -130,3 +125,84 @@ Public NotInheritable Class DialogWatcher
     End Sub
 
 End Class
+
+''' <summary>Reaches the forms' private handlers, controls and fields, and mdlCommon, by name.</summary>
+Friend Module FormMembers
+
+    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private Const BF As BindingFlags = Flags Or BindingFlags.Static
+    Private ReadOnly Common As Type = GetType(Xam07M_S.frmMain).Assembly.GetType("Xam07M_S.mdlCommon")
+
+    ''' <summary>A control (property) or field of a form, also one declared in a base class.</summary>
+    Public Function Ctl(Of T)(o As Object, name As String) As T
+        Dim p As PropertyInfo = o.GetType().GetProperty(name, Flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(o), T)
+        Dim oType As Type = o.GetType()
+        Do While oType.GetField(name, Flags) Is Nothing
+            oType = oType.BaseType
+        Loop
+        Return CType(oType.GetField(name, Flags).GetValue(o), T)
+    End Function
+
+    Public Function Fld(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, Flags).GetValue(o)
+    End Function
+
+    Public Sub SetFld(o As Object, name As String, value As Object)
+        o.GetType().GetField(name, Flags).SetValue(o, value)
+    End Sub
+
+    ''' <summary>Calls a handler or routine of a form that no control can raise from a test.</summary>
+    Public Function Run(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
+    End Function
+
+    ''' <summary>Calls a routine of mdlCommon.</summary>
+    Public Function CallCommon(ByVal sName As String, ByVal ParamArray args() As Object) As Object
+        Return Common.GetMethod(sName, BF).Invoke(Nothing, args)
+    End Function
+
+    ''' <summary>A field of the subject settings strctMySubject.</summary>
+    Public Function Subject(ByVal sField As String) As Object
+        Dim s As Object = Common.GetField("strctMySubject", BF).GetValue(Nothing)
+        Return s.GetType().GetField(sField, BF).GetValue(s)
+    End Function
+
+    ''' <summary>Starts the program's main form on the sample install, as the program does.</summary>
+    Public Function StartMain() As Xam07M_S.frmMain
+        Sandbox.Ensure()
+        Dim f As New Xam07M_S.frmMain
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Index of the row whose question code (column 21) is sCode.</summary>
+    Public Function RowOf(grid As DataGrid, sCode As String) As Integer
+        Dim t As DataTable = GridRows(grid)
+        For i As Integer = 0 To t.Rows.Count - 1
+            If CStr(t.Rows(i)(21)) = sCode Then Return i
+        Next
+        Return -1
+    End Function
+
+    Public Function Codes(grid As DataGrid) As String
+        Dim l As New List(Of String)
+        For Each r As DataRow In GridRows(grid).Rows
+            l.Add(CStr(r(21)))
+        Next
+        Return String.Join(",", l)
+    End Function
+
+    ''' <summary>Presses and releases the mouse on a cell of a grid through its own handlers.</summary>
+    Public Sub ClickCell(f As Form, gridName As String, iRow As Integer, iCol As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional upRow As Integer = -2)
+        Dim grid As DataGrid = Ctl(Of DataGrid)(f, gridName)
+        Dim r As Rectangle = grid.GetCellBounds(iRow, iCol)
+        Run(f, gridName & "_MouseDown", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + r.Height \ 2, 0))
+        If upRow = -2 Then upRow = iRow
+        r = grid.GetCellBounds(upRow, iCol)
+        Run(f, gridName & "_MouseUp", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + r.Height \ 2, 0))
+        Application.DoEvents()
+    End Sub
+
+End Module

@@ -1,83 +1,6 @@
 Imports System.Reflection
 Imports Xam07M_S
 
-''' <summary>Reaches the forms' private handlers, controls and fields by name.</summary>
-Friend Module FormMembers
-
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-
-    Public Function Ctl(Of T)(o As Object, name As String) As T
-        Return CType(o.GetType().GetProperty(name, Flags).GetValue(o), T)
-    End Function
-
-    Public Function Fld(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Flags).GetValue(o)
-    End Function
-
-    Public Sub SetFld(o As Object, name As String, value As Object)
-        o.GetType().GetField(name, Flags).SetValue(o, value)
-    End Sub
-
-    Public Function Run(o As Object, name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
-    End Function
-
-    ''' <summary>Starts the program's main form on the sample install, as the program does.</summary>
-    Public Function StartMain() As frmMain
-        Sandbox.Ensure()
-        Dim f As New frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    ''' <summary>Rows of a grid's bound table.</summary>
-    Public Function GridTable(grid As DataGrid) As DataTable
-        Return CType(grid.DataSource, DataSet).Tables(grid.DataMember)
-    End Function
-
-    ''' <summary>Index of the row whose question code (column 21) is sCode.</summary>
-    Public Function RowOf(grid As DataGrid, sCode As String) As Integer
-        Dim t As DataTable = GridTable(grid)
-        For i As Integer = 0 To t.Rows.Count - 1
-            If CStr(t.Rows(i)(21)) = sCode Then Return i
-        Next
-        Return -1
-    End Function
-
-    Public Function Codes(grid As DataGrid) As String
-        Dim l As New List(Of String)
-        For Each r As DataRow In GridTable(grid).Rows
-            l.Add(CStr(r(21)))
-        Next
-        Return String.Join(",", l)
-    End Function
-
-    ''' <summary>Presses and releases the mouse on a cell of a grid through its own handlers.</summary>
-    Public Sub ClickCell(f As Form, gridName As String, iRow As Integer, iCol As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional upRow As Integer = -2)
-        Dim grid As DataGrid = Ctl(Of DataGrid)(f, gridName)
-        Dim r As Rectangle = grid.GetCellBounds(iRow, iCol)
-        Run(f, gridName & "_MouseDown", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + r.Height \ 2, 0))
-        If upRow = -2 Then upRow = iRow
-        r = grid.GetCellBounds(upRow, iCol)
-        Run(f, gridName & "_MouseUp", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + r.Height \ 2, 0))
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Runs SQL on the sample install's index database and returns the first column.</summary>
-    Public Function Sql(sText As String) As String
-        Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(Sandbox.InstallDir, "Mathematics", "Index.mdb") & """ """ & sText & """")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using p As Process = Process.Start(psi)
-            Dim s As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return s.Trim()
-        End Using
-    End Function
-
-End Module
-
 Public Class TrayHistoryTests
 
     ' S28: checked rows go to the tray through btnPutTray; an unedited row is refused with its
@@ -94,7 +17,7 @@ Public Class TrayHistoryTests
             Assert.Equal({"編集なしの問題が含まれています。" & vbCrLf & "これをテストトレイに入れられませんでした。"}, w.Messages)
             Assert.Equal("D001M11,G005M12", Codes(dgWel))
             Dim sNowJK As String = CStr(Fld(f, "pv_sNowJK"))
-            Assert.Equal(If(Trim(sNowJK) = "", " ", sNowJK), CStr(GridTable(dgWel).Rows(0)(24)))
+            Assert.Equal(If(Trim(sNowJK) = "", " ", sNowJK), CStr(GridRows(dgWel).Rows(0)(24)))
         End Using
     End Sub
 
@@ -127,7 +50,7 @@ Public Class TrayHistoryTests
             ClickCell(f, "dgResult", RowOf(dgResult, "G006M12"), 2, MouseButtons.Right)
             Ctl(Of MenuItem)(f, "conMenuResult_TrayIn").PerformClick()
             Assert.Equal({"すでに追加されています。", "編集なしの問題はテストトレイに入れられません。"}, w.Messages)
-            Assert.Equal(3, GridTable(dgWel).Rows.Count)
+            Assert.Equal(3, GridRows(dgWel).Rows.Count)
         End Using
     End Sub
 
@@ -152,10 +75,10 @@ Public Class TrayHistoryTests
             Assert.Equal("G005M12,D001M11,G005M11", Codes(dgWel))
             w.Answers.Enqueue("No")
             Ctl(Of Button)(f, "btnClearAll").PerformClick()
-            Assert.Equal(3, GridTable(dgWel).Rows.Count)
+            Assert.Equal(3, GridRows(dgWel).Rows.Count)
             w.Answers.Enqueue("Yes")
             Ctl(Of Button)(f, "btnClearAll").PerformClick()
-            Assert.Equal(0, GridTable(dgWel).Rows.Count)
+            Assert.Equal(0, GridRows(dgWel).Rows.Count)
             Assert.Equal(2, w.Messages.Count)
         End Using
     End Sub
@@ -186,7 +109,7 @@ Public Class TrayHistoryTests
             Run(f, "tvHistory_MouseDown", tv, New MouseEventArgs(MouseButtons.Left, 2, b.X + 2, b.Y + 2, 0))
             Run(f, "tvHistory_DoubleClick", tv, EventArgs.Empty)
             Assert.Equal("G005M11,G007M11,D001M11", Codes(dgWel))
-            Assert.Equal("有", CStr(GridTable(dgWel).Rows(2)(1)))
+            Assert.Equal("有", CStr(GridRows(dgWel).Rows(2)(1)))
             Assert.Empty(w.Messages)
         End Using
     End Sub
@@ -204,19 +127,19 @@ Public Class TrayHistoryTests
                 Run(f, "tvHistory_MouseDown", tv, New MouseEventArgs(MouseButtons.Right, 1, b.X + 2, b.Y + 2, 0))
                 Run(f, "tvHistory_BeforeLabelEdit", tv, New NodeLabelEditEventArgs(node))
                 Run(f, "tvHistory_AfterLabelEdit", tv, New NodeLabelEditEventArgs(node, "微積テスト"))
-                Assert.Equal("2", Sql("SELECT COUNT(*) FROM TestLogIndex WHERE SetName='微積テスト'"))
+                Assert.Equal("2", Sandbox.Sql("Index.mdb", "SELECT COUNT(*) FROM TestLogIndex WHERE SetName='微積テスト'"))
                 node = tv.Nodes(1).Nodes(0).Nodes(1)
                 b = node.Bounds
                 Run(f, "tvHistory_MouseDown", tv, New MouseEventArgs(MouseButtons.Right, 1, b.X + 2, b.Y + 2, 0))
                 w.Answer = "OK"
                 Ctl(Of MenuItem)(f, "conMenuTrVw_DeleteNode").PerformClick()
-                Assert.Equal("1", Sql("SELECT TestKey FROM TestLogIndex WHERE SetName='微積テスト'"))
+                Assert.Equal("1", Sandbox.Sql("Index.mdb", "SELECT TestKey FROM TestLogIndex WHERE SetName='微積テスト'"))
                 Assert.Equal(1, tv.Nodes(1).Nodes(0).Nodes.Count)
                 ' the whole other date
                 b = tv.Nodes(0).Bounds
                 Run(f, "tvHistory_MouseDown", tv, New MouseEventArgs(MouseButtons.Right, 1, b.X + 2, b.Y + 2, 0))
                 Ctl(Of MenuItem)(f, "conMenuTrVw_DeleteNode").PerformClick()
-                Assert.Equal("1", Sql("SELECT COUNT(*) FROM TestLogIndex"))
+                Assert.Equal("1", Sandbox.Sql("Index.mdb", "SELECT COUNT(*) FROM TestLogIndex"))
                 Assert.Equal(1, tv.Nodes.Count)
                 Assert.Equal({"指定した履歴を削除してよろしいですか？", "指定した履歴を削除してよろしいですか？"}, w.Messages)
             End Using

@@ -8,8 +8,8 @@ Public Class MenuItemTests
         w.OnForm = Sub(d As Form)
                        If bDone Then Exit Sub
                        bDone = True
-                       Ctl(Of ComboBox)(dlg, "fileNameComboBox").Text = sPath
-                       Ctl(Of Button)(dlg, "openSaveButton").PerformClick()
+                       Member(Of ComboBox)(dlg, "fileNameComboBox").Text = sPath
+                       Member(Of Button)(dlg, "openSaveButton").PerformClick()
                    End Sub
     End Sub
 
@@ -41,19 +41,19 @@ Public Class MenuItemTests
     ' S36, S37: the history exported to CSV imports back into the history tree as new sets.
     <Fact>
     Public Sub HistoryExportImportsBackIntoTree()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCsv As String = Path.Combine(Sandbox.Root, "history.csv")
         File.Delete(sCsv)
         Try
             Using w As New DialogWatcher
-                AcceptFile(w, Ctl(Of FileDialog)(f, "SaveFileDialog1"), sCsv)
-                Ctl(Of MenuItem)(f, "MenuTHistoryExp").PerformClick()
+                AcceptFile(w, Member(Of FileDialog)(f, "SaveFileDialog1"), sCsv)
+                Member(Of MenuItem)(f, "MenuTHistoryExp").PerformClick()
                 Dim iRows As Integer = File.ReadAllLines(sCsv).Length - 1
                 Assert.True(iRows > 0)
-                AcceptFile(w, Ctl(Of FileDialog)(f, "OpenFileDialog1"), sCsv)
-                Ctl(Of MenuItem)(f, "MenuTHistoryInp").PerformClick()
+                AcceptFile(w, Member(Of FileDialog)(f, "OpenFileDialog1"), sCsv)
+                Member(Of MenuItem)(f, "MenuTHistoryInp").PerformClick()
                 Assert.Empty(w.Messages)
-                Assert.Equal(2 * iRows, Leaves(Ctl(Of TreeView)(f, "tvHistory").Nodes))
+                Assert.Equal(2 * iRows, Leaves(Member(Of TreeView)(f, "tvHistory").Nodes))
             End Using
         Finally
             f.Close()
@@ -64,15 +64,15 @@ Public Class MenuItemTests
     ' S38: the search results are written as CSV without the check column; over 1000 rows are refused.
     <Fact>
     Public Sub ResultExportWritesTheListedRows()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCsv As String = Path.Combine(Sandbox.Root, "result.csv")
         File.Delete(sCsv)
         Try
-            Dim g As DataGrid = Ctl(Of DataGrid)(f, "dgResult")
+            Dim g As DataGrid = Member(Of DataGrid)(f, "dgResult")
             Dim t As DataTable = CType(g.DataSource, DataSet).Tables(g.DataMember)
             Using w As New DialogWatcher
-                AcceptFile(w, Ctl(Of FileDialog)(f, "SaveFileDialog1"), sCsv)
-                Ctl(Of MenuItem)(f, "MenuTResultExp").PerformClick()
+                AcceptFile(w, Member(Of FileDialog)(f, "SaveFileDialog1"), sCsv)
+                Member(Of MenuItem)(f, "MenuTResultExp").PerformClick()
                 Dim sLines() As String = File.ReadAllLines(sCsv)
                 Assert.Equal(t.Rows.Count + 1, sLines.Length)
                 Assert.Equal(t.Columns(1).ColumnName, sLines(0).Split(","c)(0))
@@ -82,7 +82,7 @@ Public Class MenuItemTests
                 Do While t.Rows.Count <= 1000
                     t.ImportRow(t.Rows(0))
                 Loop
-                Ctl(Of MenuItem)(f, "MenuTResultExp").PerformClick()
+                Member(Of MenuItem)(f, "MenuTResultExp").PerformClick()
                 Assert.Equal({"エクスポート処理する行が多すぎます。" & vbCrLf & "1000件以内に絞りこんでください。"}, w.Messages)
                 Assert.False(File.Exists(sCsv))
             End Using
@@ -94,8 +94,8 @@ Public Class MenuItemTests
     ' S43 File > 終了 closes the main window.
     <Fact>
     Public Sub ExitClosesMainWindow()
-        Dim f As frmMain = StartMain()
-        Ctl(Of MenuItem)(f, "MenuExit").PerformClick()
+        Dim f As frmMain = Sandbox.OpenMain()
+        Member(Of MenuItem)(f, "MenuExit").PerformClick()
         Assert.True(f.IsDisposed)
     End Sub
 
@@ -107,7 +107,7 @@ Public Class MenuItemTests
     <InlineData("MenuFOpenIchitaro", "Data2006/Ichitaro", "zz.jtd")>
     <InlineData("MenuFOpenLib", "Temp/Word", "zz.dot")>
     Public Sub FileOpenOpensTheChosenFile(ByVal sMenu As String, ByVal sDir As String, ByVal sName As String)
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sFile As String = Path.Combine(Sandbox.InstallDir, sDir, sName)
         Dim sInitDir As String = Nothing
         MakeRecorder(sFile, sMenu)
@@ -116,8 +116,8 @@ Public Class MenuItemTests
         Try
             Console.SetOut(oNew)
             Using w As New DialogWatcher
-                AcceptFile(w, Ctl(Of FileDialog)(f, "OpenFileDialog1"), sFile)
-                Ctl(Of MenuItem)(f, sMenu).PerformClick()
+                AcceptFile(w, Member(Of FileDialog)(f, "OpenFileDialog1"), sFile)
+                Member(Of MenuItem)(f, sMenu).PerformClick()
                 Assert.Empty(w.Messages)
             End Using
         Finally
@@ -125,17 +125,17 @@ Public Class MenuItemTests
             f.Close()
             File.Delete(sFile)
         End Try
-        Assert.Equal(Path.Combine(Sandbox.InstallDir, sDir), Ctl(Of FileDialog)(f, "OpenFileDialog1").InitialDirectory.Replace("\", "/").TrimEnd("/"c).Replace("//", "/"))
+        Assert.Equal(Path.Combine(Sandbox.InstallDir, sDir), Member(Of FileDialog)(f, "OpenFileDialog1").InitialDirectory.Replace("\", "/").TrimEnd("/"c).Replace("//", "/"))
         Assert.True(If(sName.EndsWith(".pdf"), Started(sMenu), oNew.ToString().Contains(sFile)))
     End Sub
 
     ' S43 Tools > 問題データのインストール starts the copy tool beside the menu.
     <Fact>
     Public Sub InstallDataStartsCopyTool()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         MakeRecorder(Path.Combine(Sandbox.InstallDir, "XamCopyTool.exe"), "XamCopyTool")
         Try
-            Ctl(Of MenuItem)(f, "MenuTInstData").PerformClick()
+            Member(Of MenuItem)(f, "MenuTInstData").PerformClick()
             Assert.True(Started("XamCopyTool"))
         Finally
             f.Close()
@@ -150,16 +150,16 @@ Public Class MenuItemTests
     <InlineData("MenuHTut", "HtmlFiles/tutorial/index.htm", "ファイル(index.htm)が見つかりません")>
     <InlineData("MenuHPDFManual", "ManualXam07.pdf", "マニュアルファイル(ManualXam07.pdf)が見つかりません")>
     Public Sub HelpItemStartsItsFile(ByVal sMenu As String, ByVal sFile As String, ByVal sMsg As String)
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         sFile = Path.Combine(Sandbox.InstallDir, sFile)
         File.Delete(sFile)
         Try
             Using w As New DialogWatcher
-                Ctl(Of MenuItem)(f, sMenu).PerformClick()
+                Member(Of MenuItem)(f, sMenu).PerformClick()
                 Assert.Equal({sMsg}, w.Messages)
             End Using
             MakeRecorder(sFile, sMenu)
-            Ctl(Of MenuItem)(f, sMenu).PerformClick()
+            Member(Of MenuItem)(f, sMenu).PerformClick()
             Assert.True(Started(sMenu))
         Finally
             f.Close()
@@ -171,12 +171,12 @@ Public Class MenuItemTests
     ' folder, so a recorder at that relative path sees the start.
     <Fact>
     Public Sub UserPageStartsInfoUrl()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCwd As String = Environment.CurrentDirectory
         Try
             Environment.CurrentDirectory = Sandbox.Root
             MakeRecorder(Path.Combine(Sandbox.Root, "https:/www.publisher.example/user/xam2007/info.php"), "UserPage")
-            Ctl(Of MenuItem)(f, "MenuHUserPage").PerformClick()
+            Member(Of MenuItem)(f, "MenuHUserPage").PerformClick()
             Assert.True(Started("UserPage"))
         Finally
             Environment.CurrentDirectory = sCwd

@@ -3,23 +3,14 @@ Imports Microsoft.Win32
 Imports Xam07M_S
 
 ''' <summary>
-''' Starts the mathematics program's main window on the sample install and reaches its members
-''' (controls, mdlCommon) by name.
+''' Reaches members of the mathematics program (controls, mdlCommon) by name.
 ''' </summary>
 Friend Module RegMenuSupport
 
     Public Const BF As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Public ReadOnly Common As Type = GetType(frmMain).Assembly.GetType("Xam07M_S.mdlCommon")
 
-    Public Function StartMain() As frmMain
-        Sandbox.Ensure()
-        Dim f As New frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    Public Function Ctl(Of T)(ByVal o As Object, ByVal sName As String) As T
+    Public Function Member(Of T)(ByVal o As Object, ByVal sName As String) As T
         Dim p As PropertyInfo = o.GetType().GetProperty(sName, BF)
         If p IsNot Nothing Then Return CType(p.GetValue(o), T)
         Dim oType As Type = o.GetType()
@@ -45,23 +36,23 @@ Public Class RegistTests
     ' S40: Help > キー登録 stores the ID and key where ReadRegistry reads them; an empty key is refused.
     <Fact>
     Public Sub KeyRegistrationStoresIdAndKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Try
             Using w As New DialogWatcher
                 w.OnForm = Sub(d As Form)
-                               Ctl(Of TextBox)(d, "txtUserID").Text = "USER01"
-                               Ctl(Of TextBox)(d, "txtKey").Text = "KEY01"
-                               Ctl(Of Button)(d, "btnOK").PerformClick()
+                               Member(Of TextBox)(d, "txtUserID").Text = "USER01"
+                               Member(Of TextBox)(d, "txtKey").Text = "KEY01"
+                               Member(Of Button)(d, "btnOK").PerformClick()
                            End Sub
-                Ctl(Of MenuItem)(f, "MenuHUserKey").PerformClick()
+                Member(Of MenuItem)(f, "MenuHUserKey").PerformClick()
             End Using
             Assert.Equal("USER01", Subject("sUserID"))
             Assert.Equal("KEY01", Subject("sRegKey"))
 
             Using d As New frmUsrRegist, w As New DialogWatcher
                 d.Show()
-                Ctl(Of TextBox)(d, "txtUserID").Text = "USER02"
-                Ctl(Of Button)(d, "btnOK").PerformClick()
+                Member(Of TextBox)(d, "txtUserID").Text = "USER02"
+                Member(Of Button)(d, "btnOK").PerformClick()
                 Assert.Equal({"キーが入力されていません。"}, w.Messages)
                 Assert.True(d.Visible)
             End Using
@@ -90,18 +81,18 @@ Public Class RegistTests
     ' S27: the question-info page refuses without a valid registration and opens nothing.
     <Fact>
     Public Sub InfoPageRefusesWithoutValidKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Assert.Equal({"キー登録をすませてから実行してください。", "キー登録をすませてから実行してください。"},
-                     ClickWithoutAndWithKey(f, Sub() Ctl(Of Button)(f, "btnDispInfo").PerformClick()))
+                     ClickWithoutAndWithKey(f, Sub() Member(Of Button)(f, "btnDispInfo").PerformClick()))
     End Sub
 
     ' Tools > Webアップデート refuses like the Options key tab and records no update time.
     <Fact>
     Public Sub WebUpdateRefusesWithoutValidKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Assert.Equal({"キー登録が必要です。", "キー登録が必要です。"},
                      ClickWithoutAndWithKey(f, Sub()
-                                                   Ctl(Of MenuItem)(f, "MenuTWebUpdate").PerformClick()
+                                                   Member(Of MenuItem)(f, "MenuTWebUpdate").PerformClick()
                                                    Assert.Null(Registry.CurrentUser.OpenSubKey("SOFTWARE\LANRILOR\XAM2007\Mathematics").GetValue("WebUpdateTime"))
                                                End Sub))
     End Sub

@@ -7,7 +7,7 @@ Public Class RegistTests
     ' S40: Help > キー登録 stores the ID and key where ReadRegistry reads them; an empty key is refused.
     <Fact>
     Public Sub KeyRegistrationStoresIdAndKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Try
             Using w As New DialogWatcher
                 w.OnForm = Sub(d As Form)
@@ -52,7 +52,7 @@ Public Class RegistTests
     ' S27: the question-info page refuses without a valid registration and opens nothing.
     <Fact>
     Public Sub InfoPageRefusesWithoutValidKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Assert.Equal({"キー登録をすませてから実行してください。", "キー登録をすませてから実行してください。"},
                      ClickWithoutAndWithKey(f, Sub() Ctl(Of Button)(f, "btnDispInfo").PerformClick()))
     End Sub
@@ -60,7 +60,7 @@ Public Class RegistTests
     ' Tools > Webアップデート refuses like the Options key tab and records no update time.
     <Fact>
     Public Sub WebUpdateRefusesWithoutValidKey()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Assert.Equal({"キー登録が必要です。", "キー登録が必要です。"},
                      ClickWithoutAndWithKey(f, Sub()
                                                    Ctl(Of MenuItem)(f, "MenuTWebUpdate").PerformClick()

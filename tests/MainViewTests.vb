@@ -3,26 +3,28 @@ Imports Xam07M_S
 ' S14-S20: the condition trail, browsing, checking, preview, memo and panes of the main window.
 Public Class MainViewTests
 
-    ' S14: back, back from the second page, forward and a click on a trail column.
+    ' S14: a click on a trail column jumps to that step; back, forward, and back from the second page.
     <Fact>
     Public Sub BackForwardAndJumpInTheTrail()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.btnJKNendo2006.PerformClick()
-            f.btnJKKousyuKokuritu.PerformClick()
+            f.btnJKKousyuKouritu.PerformClick()
             Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
-            f.btnJKBack.PerformClick()
-            Assert.Equal(11, Sandbox.GridRows(f.dgResult).Rows.Count)
-            f.btnJKBack2.PerformClick()
-            Assert.Equal(20, Sandbox.GridRows(f.dgResult).Rows.Count)
-            f.btnJKForward.PerformClick()
-            Assert.Equal(1, mdlCommon.pb_iSearchTreeIndex)
-            Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
-            Dim col2 As Rectangle = f.grdSearchTree.GetCellBounds(0, 2)
-            Dim header As New MouseEventArgs(MouseButtons.Left, 1, col2.X + 5, 2, 0)
+            Dim x As Integer = 0
+            Do Until f.grdSearchTree.HitTest(x, 5).Column = 1 Or x > f.grdSearchTree.Width
+                x += 1
+            Loop
+            Dim header As New MouseEventArgs(MouseButtons.Left, 1, x + 2, 5, 0)
             Run(f, "grdSearchTree_MouseDown", f.grdSearchTree, header)
             Run(f, "grdSearchTree_MouseUp", f.grdSearchTree, header)
-            Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
-            Assert.Equal("6", f.lblMaxRecCount.Text)
+            Assert.Equal(1, mdlCommon.pb_iSearchTreeIndex)
+            Assert.Equal(11, Sandbox.GridRows(f.dgResult).Rows.Count)
+            f.btnJKBack.PerformClick()
+            Assert.Equal(20, Sandbox.GridRows(f.dgResult).Rows.Count)
+            f.btnJKForward.PerformClick()
+            Assert.Equal("11", f.lblMaxRecCount.Text)
+            f.btnJKBack2.PerformClick()
+            Assert.Equal(0, mdlCommon.pb_iSearchTreeIndex)
             Assert.Empty(w.Messages)
         End Using
     End Sub
@@ -67,7 +69,9 @@ Public Class MainViewTests
             Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.True(CBool(r(0))))
             f.btnAllUnChecked.PerformClick()
             Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.False(CBool(r(0))))
-            f.dgResult.CurrentRowIndex = 3
+            ClickCell(f, "dgResult", 2, 0)
+            Assert.True(CBool(rows.Rows(2)(0)))
+            ClickCell(f, "dgResult", 3, 5, MouseButtons.Right)
             f.conMenuResult_CheckOn.PerformClick()
             Assert.True(CBool(rows.Rows(3)(0)))
             f.conMenuResult_CheckOff.PerformClick()
@@ -99,6 +103,8 @@ Public Class MainViewTests
     Public Sub MemoIsSavedInBothDatabases()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.dgResult.CurrentRowIndex = 1
+            f.btnSizeKaniHyouji.PerformClick()
+            f.TabCtrPreview.SelectedTab = f.TabPage10
             Sandbox.Pump(200)
             f.btnLockMemo.PerformClick()
             f.txtMemo.Text = "確率の基本"

@@ -11,7 +11,6 @@ Public Class SearchTests
     ' at present the start overflows the stack (dgResult_DataSourceChanged -> ShowCurrentPreview ->
     ' DataGrid.CurrentRowIndex -> DataGrid.SetDataSource -> DataSourceChanged ...), which aborts the
     ' test host. S1 btnGo and S2-S6 also need their Handles clauses (issue 8).
-    Private Const WAIT As String = "frmMain start overflows the stack on Mono (dgResult_DataSourceChanged)"
 
     ' Starts the main window as the program does (sample install, all sample rows shown).
     Private Shared Function Start() As frmMain
@@ -42,7 +41,7 @@ Public Class SearchTests
 
     ' S1: free word in the memo, Enter in cboFreeWord; the word is saved in KeyIndex and only the
     ' newest 20 keywords are kept (the oldest sample keyword 接線 goes).
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S1_FreeWordMemoSavesKeywordKeepingNewest20()
         Sandbox.Install()
         Using w As New DialogWatcher, f As frmMain = Start()
@@ -64,7 +63,7 @@ Public Class SearchTests
     End Sub
 
     ' S1 with the other targets, through btnGo.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S1_FreeWordUniversityQuestionCategory()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.rdoDaigaku.Checked = True
@@ -83,7 +82,7 @@ Public Class SearchTests
     End Sub
 
     ' S1b: the keyword list newest first or in kana order.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S1b_KeywordListOrder()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.rdoHidukeJun.Checked = True
@@ -94,7 +93,7 @@ Public Class SearchTests
     End Sub
 
     ' S2 year and S3 school type, one after the other.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S2_S3_YearThenSchoolType()
         Using w As New DialogWatcher, f As frmMain = Start()
             Click(f.btnJKNendo2003)
@@ -105,7 +104,7 @@ Public Class SearchTests
     End Sub
 
     ' A condition that matches nothing says so and rolls back: 2006 and 国立 has no rows.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S3_NoRecordRollsBack()
         Using w As New DialogWatcher, f As frmMain = Start()
             Click(f.btnJKNendo2006)
@@ -117,7 +116,7 @@ Public Class SearchTests
     End Sub
 
     ' S4 edited, S5 answer, S6 memo.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S4_S5_S6_EditedAnswerMemo()
         Using w As New DialogWatcher, f As frmMain = Start()
             Click(f.btnJKHensyuNasi)
@@ -134,7 +133,7 @@ Public Class SearchTests
     End Sub
 
     ' S7 category: 数学Ⅰ, 大分類 方程式と不等式, then NOT 中分類 二次方程式.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S7_CategoryAndNot()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.rdoKamoku_1.Checked = True
@@ -150,7 +149,7 @@ Public Class SearchTests
     End Sub
 
     ' S8 difficulty (難しい or やや難しい), then its NOT.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S8_DifficultyAndNot()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.lboxJKNanido.SetSelected(2, True)
@@ -165,7 +164,7 @@ Public Class SearchTests
     End Sub
 
     ' S9 answer format 記述 (also 記述・穴埋め), then NOT 記述 or マーク.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S9_AnswerFormatAndNot()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.lboxJKKaitou.SetSelected(0, True)
@@ -180,7 +179,7 @@ Public Class SearchTests
     End Sub
 
     ' S10 schedule: March, then 後期; C方式; 前期.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S10_Schedule()
         Using w As New DialogWatcher, f As frmMain = Start()
             Click(f.btnJKMar)
@@ -197,7 +196,7 @@ Public Class SearchTests
     End Sub
 
     ' S11 faculty: the whole 医療系, then 理工系 / 工学・情報.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S11_Faculty()
         Using w As New DialogWatcher, f As frmMain = Start()
             Assert.Equal("理工系,医療系", Items(f.cmbJKKeitou))
@@ -213,7 +212,7 @@ Public Class SearchTests
     End Sub
 
     ' S12 university by kana: the whole さ行, then か行 / き.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S12_UniversityByKana()
         Using w As New DialogWatcher, f As frmMain = Start()
             f.cmbJKKanaGyou.SelectedItem = "さ行"
@@ -228,7 +227,7 @@ Public Class SearchTests
     End Sub
 
     ' S13 region: the whole 関東, then 近畿 / 大阪府.
-    <Fact(Skip:=WAIT)>
+    <Fact>
     Public Sub S13_Region()
         Using w As New DialogWatcher, f As frmMain = Start()
             Assert.Equal("関東,近畿", Items(f.cmbJKchiiki))

@@ -49,9 +49,9 @@ regkey "$HKLM" "$KEY\\Mathematics" "InstallDir=$SUBJ/" "TempDir=$DIR/Temp" \
   "DataDir06=$DIR/Data2006" "DataDir07=" "SourceDir=$DIR/Source"
 regkey "$HKLM" "$KEY\\Mathematics\\INFO" "COMPANYNAME=Sample School" "ProductName=Xam2007 数学" \
   "ProductVersion=1.00.0000" "USERNAME=Sample User" "USERID=" "REGKEY="
-regkey "$HKCU" "$KEY\\Mathematics" "WpApp=Word" "InstallFlag=1" "DefaultTemplate=B5縦-無地" \
+regkey "$HKCU" "$KEY\\Mathematics" "WpApp=Word" "InstallFlag=1" "DefaultTemplate=B5縦-無地.dot" \
   "IndexSelect=Normal" "Select00=False" "Select01=False" "Select02=False" "Select03=True" \
-  "Select04=False" "Select05=False" "Select06=True" "Select07=False" "TestMakeOption=_Auto" \
-  "TestMakeRecord=_Yes" "TestMondaiOrder=0" "TestOutputInfo=1100000" "WebUpdateMode=3" \
+  "Select04=False" "Select05=False" "Select06=True" "Select07=False" "TestMakeOption=Auto" \
+  "TestMakeRecord=yes" "TestMondaiOrder=0" "TestOutputInfo=1100000" "WebUpdateMode=3" \
   "WebUpdateFile=10011111" "UserLevel=normal"
 echo "installed in $DIR"

@@ -51,8 +51,8 @@ Public Class frmMakeTestWiz
                 Exit Sub
             End If
 
-            ' 履歴をとる（_Yes / yes、未設定も記録する）
-            If LCase(Replace(strctMySubject.sTestMakeHistory & "", "_", "")) <> "no" Then
+            ' 履歴をとる
+            If LCase(strctMySubject.sTestMakeHistory) = "yes" Then
                 If AddTestHistory(sSetName, Now) = False Then
                     Me.Cursor = Cursors.Default
                     Exit Sub
@@ -85,7 +85,7 @@ Public Class frmMakeTestWiz
     ''' </summary>
     Private Function MakeTestDocument(ByVal sSetName As String) As Boolean
         Dim i, n, iCount, iYear As Integer
-        Dim sAppDirName, sAppExtName, sTempExt, sTempWf As String
+        Dim sAppDirName, sAppExtName, sTempWf As String
         Dim sDaimonNo, sErrMsg, sHead, sStart, sEnd1, sEnd2 As String
         Dim sDocMark(), sAnsMark() As String
         Dim bAnswer As Boolean
@@ -103,18 +103,13 @@ Public Class frmMakeTestWiz
         If strctMySubject.sInitWpApp.ToLower() = "word" Then
             sAppDirName = "\Word\"
             sAppExtName = ".DOC"
-            sTempExt = ".dot"
         Else ' "一太郎" then
             sAppDirName = "\Ichitaro\"
             sAppExtName = ".JTD"
-            sTempExt = ".jtt"
         End If
 
-        '既定のテンプレート（拡張子なしで登録されていれば付ける）
+        '既定のテンプレート
         sTempWf = strctMySubject.sInitTempDir & sAppDirName & strctMySubject.sDefTemplate
-        If IO.Path.GetExtension(strctMySubject.sDefTemplate & "") = "" Then
-            sTempWf = sTempWf & sTempExt
-        End If
         If Dir(sTempWf) = "" Then
             MessageBox.Show(pb_csMsg_04 & vbCrLf & "ファイル名：" & sTempWf, MSGTTL_ERR, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
@@ -138,8 +133,8 @@ Public Class frmMakeTestWiz
                 Return False
             End If
 
-            '１問ずつ問い合わせ（_Manual）
-            If LCase(Replace(strctMySubject.sTestMakeOption & "", "_", "")) = "manual" Then
+            '１問ずつ問い合わせ
+            If LCase(strctMySubject.sTestMakeOption) = "manual" Then
                 If MsgBoxResult.No = MsgBox(CStr(i + 1) & "問目（" & sDaimonNo & "）をテストに入れますか？", 36, MSGTTL_ASK) Then
                     pv_sFiles(i) = ""
                 End If

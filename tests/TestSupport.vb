@@ -93,13 +93,17 @@ Public NotInheritable Class DialogWatcher
     Public Answer As String = "OK"
     Public OnForm As Action(Of Form)
     Private WithEvents pv_Timer As New Timer With {.Interval = 50}
+    Private ReadOnly pv_Busy As New List(Of Form)
 
     Public Sub New()
         pv_Timer.Start()
     End Sub
 
     Private Sub pv_Timer_Tick(sender As Object, e As EventArgs) Handles pv_Timer.Tick
-        For Each f As Form In New ArrayList(Application.OpenForms)
+        ' The newest form first, so a message box over a modal dialog is answered before the dialog.
+        Dim forms As New ArrayList(Application.OpenForms)
+        forms.Reverse()
+        For Each f As Form In forms
             If f.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" Then
                 If Not f.Visible Then Continue For
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
@@ -112,8 +116,17 @@ Public NotInheritable Class DialogWatcher
                 If target Is Nothing Then target = buttons(0)
                 target.PerformClick()
                 Exit For
-            ElseIf f.Modal AndAlso f.Visible AndAlso OnForm IsNot Nothing Then
-                OnForm(f)
+            ElseIf f.Modal AndAlso f.Visible AndAlso OnForm IsNot Nothing AndAlso Not pv_Busy.Contains(f) Then
+                ' Run outside this tick, so a message box that the handling opens is answered too.
+                Dim target As Form = f
+                pv_Busy.Add(target)
+                target.BeginInvoke(New MethodInvoker(Sub()
+                                                         Try
+                                                             OnForm(target)
+                                                         Finally
+                                                             pv_Busy.Remove(target)
+                                                         End Try
+                                                     End Sub))
                 Exit For
             End If
         Next

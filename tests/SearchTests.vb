@@ -7,25 +7,6 @@ Imports Xam07M_S
 ''' </summary>
 Public Class SearchTests
 
-    ' Remove once frmMain starts on the sample database under Mono (see the report of issue 4):
-    ' at present the start overflows the stack (dgResult_DataSourceChanged -> ShowCurrentPreview ->
-    ' DataGrid.CurrentRowIndex -> DataGrid.SetDataSource -> DataSourceChanged ...), which aborts the
-    ' test host. S1 btnGo and S2-S6 also need their Handles clauses (issue 8).
-
-    ' Starts the main window as the program does (sample install, all sample rows shown).
-    Private Shared Function Start() As frmMain
-        Sandbox.Ensure()
-        Dim f As New frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    Private Shared Function Found(f As frmMain) As String
-        Dim t As DataTable = CType(f.dgResult.DataSource, DataSet).Tables("t_MainIndex")
-        Return String.Join(",", From r As DataRow In t.Rows Select CStr(r("問題ｺｰﾄﾞ")))
-    End Function
-
     Private Shared Sub Click(b As Button)
         b.PerformClick()
         Application.DoEvents()
@@ -43,48 +24,54 @@ Public Class SearchTests
     ' newest 20 keywords are kept (the oldest sample keyword 接線 goes).
     <Fact>
     Public Sub S1_FreeWordMemoSavesKeywordKeepingNewest20()
-        Sandbox.Install()
-        Using w As New DialogWatcher, f As frmMain = Start()
-            f.rdoMemo.Checked = True
-            f.cboFreeWord.Text = "頻出"
-            PressEnter(f.cboFreeWord)
-            Assert.Equal("G007M11,G008M12", Found(f))
-            For i As Integer = 1 To 17
-                f.cboFreeWord.Text = "語" & i.ToString("00")
+        Try
+            Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+                f.rdoMemo.Checked = True
+                f.cboFreeWord.Text = "頻出"
                 PressEnter(f.cboFreeWord)
-            Next
-            Assert.Equal(17, w.Messages.Count)
-            Assert.Equal("G007M11,G008M12", Found(f))
-            f.rdo50OnJun.Checked = True
-            Assert.Equal(20, f.cboFreeWord.Items.Count)
-            Assert.DoesNotContain("接線", Items(f.cboFreeWord))
-            Assert.Contains("頻出", Items(f.cboFreeWord))
-        End Using
+                Assert.Equal("G007M11,G008M12", Codes(f.dgResult))
+                For i As Integer = 1 To 17
+                    f.cboFreeWord.Text = "語" & i.ToString("00")
+                    PressEnter(f.cboFreeWord)
+                Next
+                Assert.Equal(17, w.Messages.Count)
+                Assert.Equal("G007M11,G008M12", Codes(f.dgResult))
+                Assert.Equal("20|0|1", Sandbox.Sql("Index.mdb", "SELECT COUNT(*), SUM(KeyWord='接線'), SUM(KeyWord='頻出') FROM KeyIndex"))
+                Assert.Equal(20, f.cboFreeWord.Items.Count)
+            End Using
+        Finally
+            Sandbox.Install()
+        End Try
     End Sub
 
     ' S1 with the other targets, through btnGo.
     <Fact>
     Public Sub S1_FreeWordUniversityQuestionCategory()
-        Using w As New DialogWatcher, f As frmMain = Start()
-            f.rdoDaigaku.Checked = True
-            f.cboFreeWord.Text = "一般入試"
-            Click(f.btnGo)
-            Assert.Equal("D002M11,D002M12,G006M11,G006M12,G008M11,G008M12,G008M13", Found(f))
-            f.rdoBunrui.Checked = True
-            f.cboFreeWord.Text = "確率"
-            Click(f.btnGo)
-            Assert.Equal("G006M11,G008M12", Found(f))
-            f.rdoMondai.Checked = True
-            f.cboFreeWord.Text = "判別式"
-            Click(f.btnGo)
-            Assert.Equal("G008M12", Found(f))
-        End Using
+        Try
+            Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+                f.rdoDaigaku.Checked = True
+                f.cboFreeWord.Text = "一般入試"
+                Click(f.btnGo)
+                Assert.Equal("D002M11,D002M12,G006M11,G006M12,G008M11,G008M12,G008M13", Codes(f.dgResult))
+                f.rdoBunrui.Checked = True
+                f.cboFreeWord.Text = "独立"
+                Click(f.btnGo)
+                Assert.Equal("G006M11,G008M12", Codes(f.dgResult))
+                f.rdoMondai.Checked = True
+                f.cboFreeWord.Text = "判別式"
+                Click(f.btnGo)
+                Assert.Equal("G008M12", Codes(f.dgResult))
+                Assert.Empty(w.Messages)
+            End Using
+        Finally
+            Sandbox.Install()
+        End Try
     End Sub
 
     ' S1b: the keyword list newest first or in kana order.
     <Fact>
     Public Sub S1b_KeywordListOrder()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.rdoHidukeJun.Checked = True
             Assert.Equal("面積,確率,接線", Items(f.cboFreeWord))
             f.rdo50OnJun.Checked = True
@@ -95,150 +82,160 @@ Public Class SearchTests
     ' S2 year and S3 school type, one after the other.
     <Fact>
     Public Sub S2_S3_YearThenSchoolType()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKNendo2003)
-            Assert.Equal("D001M11,D001M12,D001M13,D002M11,D002M12,D003M11,D003M12,D003M13,D004M11", Found(f))
+            Assert.Equal("D001M11,D001M12,D001M13,D002M11,D002M12,D003M11,D003M12,D003M13,D004M11", Codes(f.dgResult))
             Click(f.btnJKKousyuKokuritu)
-            Assert.Equal("D003M11,D003M12,D003M13,D004M11", Found(f))
+            Assert.Equal("D003M11,D003M12,D003M13,D004M11", Codes(f.dgResult))
         End Using
     End Sub
 
     ' A condition that matches nothing says so and rolls back: 2006 and 国立 has no rows.
     <Fact>
     Public Sub S3_NoRecordRollsBack()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKNendo2006)
             Click(f.btnJKKousyuKokuritu)
             Assert.Equal({"該当するデータが１件もありません。"}, w.Messages.ToArray())
             Click(f.btnJKKousyuKouritu)
-            Assert.Equal("G007M11,G007M12,G007M13,G008M11,G008M12,G008M13", Found(f))
+            Assert.Equal("G007M11,G007M12,G007M13,G008M11,G008M12,G008M13", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S4 edited, S5 answer, S6 memo.
     <Fact>
     Public Sub S4_S5_S6_EditedAnswerMemo()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKHensyuNasi)
-            Assert.Equal("D002M12,D004M11,G006M12,G008M12", Found(f))
+            Assert.Equal("D002M12,D004M11,G006M12,G008M12", Codes(f.dgResult))
             Click(f.btnJKKaitouAri)
-            Assert.Equal("G006M12", Found(f))
+            Assert.Equal("G006M12", Codes(f.dgResult))
             Click(f.btnJKMemoAri)
-            Assert.Equal("G006M12", Found(f))
+            Assert.Equal("G006M12", Codes(f.dgResult))
             Click(f.btnClearJoken)
             Click(f.btnJKKaitouNasi)
             Click(f.btnJKMemoNasi)
-            Assert.Equal("D001M13,D002M12,D003M12,D004M11,G007M12", Found(f))
+            Assert.Equal("D001M13,D002M12,D003M12,D004M11,G007M12", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S7 category: 数学Ⅰ, 大分類 方程式と不等式, then NOT 中分類 二次方程式.
     <Fact>
     Public Sub S7_CategoryAndNot()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage2
             f.rdoKamoku_1.Checked = True
             Assert.Equal({"方程式と不等式"}, f.lboxJKDaibunrui.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
             f.lboxJKDaibunrui.SelectedIndex = 0
             Click(f.btnJKMondaiNaiyou)
-            Assert.Equal("D001M11,D001M12,D001M13,D003M12,D004M11,G006M12,G007M11,G007M13,G008M11,G008M12", Found(f))
+            Assert.Equal("D001M11,D001M12,D001M13,D003M12,D004M11,G006M12,G007M11,G007M13,G008M11,G008M12", Codes(f.dgResult))
             f.lboxJKCyubunrui.SelectedItem = "二次方程式"
             f.chkJKMondaiNaiyouNot.Checked = True
             Click(f.btnJKMondaiNaiyou)
-            Assert.Equal("D001M13,G007M13,G008M11", Found(f))
+            Assert.Equal("D001M13,G007M13,G008M11", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S8 difficulty (難しい or やや難しい), then its NOT.
     <Fact>
     Public Sub S8_DifficultyAndNot()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage3
             f.lboxJKNanido.SetSelected(2, True)
             f.lboxJKNanido.SetSelected(3, True)
             Click(f.btnJKNanido)
-            Assert.Equal("D002M11,D002M12,D003M11,D003M12,G006M12,G007M11,G007M12,G008M13", Found(f))
+            Assert.Equal("D002M11,D002M12,D003M11,D003M12,G006M12,G007M11,G007M12,G008M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
+            f.lboxJKNanido.SetSelected(2, True)
+            f.lboxJKNanido.SetSelected(3, True)
             f.chkJKNanidoNot.Checked = True
             Click(f.btnJKNanido)
-            Assert.Equal("D001M11,D001M12,D001M13,D003M13,D004M11,G005M11,G005M12,G005M13,G006M11,G007M13,G008M11,G008M12", Found(f))
+            Assert.Equal("D001M11,D001M12,D001M13,D003M13,D004M11,G005M11,G005M12,G005M13,G006M11,G007M13,G008M11,G008M12", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S9 answer format 記述 (also 記述・穴埋め), then NOT 記述 or マーク.
     <Fact>
     Public Sub S9_AnswerFormatAndNot()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage4
             f.lboxJKKaitou.SetSelected(0, True)
             Click(f.btnJKKaitou)
-            Assert.Equal("D002M11,D002M12,D003M12,G007M11,G008M12,G008M13", Found(f))
+            Assert.Equal("D002M11,D002M12,D003M12,G007M11,G008M12,G008M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
+            f.lboxJKKaitou.SetSelected(0, True)
             f.lboxJKKaitou.SetSelected(1, True)
             f.chkJKKaitouNot.Checked = True
             Click(f.btnJKKaitou)
-            Assert.Equal("D001M13,D003M11,D003M13,D004M11,G006M11,G006M12,G007M12,G007M13,G008M11", Found(f))
+            Assert.Equal("D001M13,D003M11,D003M13,D004M11,G006M11,G006M12,G007M12,G007M13,G008M11", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S10 schedule: March, then 後期; C方式; 前期.
     <Fact>
     Public Sub S10_Schedule()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage8
             Click(f.btnJKMar)
-            Assert.Equal("D004M11,G008M11,G008M12,G008M13", Found(f))
+            Assert.Equal("D004M11,G008M11,G008M12,G008M13", Codes(f.dgResult))
             Click(f.btnJKKouki)
-            Assert.Equal("D004M11", Found(f))
+            Assert.Equal("D004M11", Codes(f.dgResult))
             Click(f.btnClearJoken)
             Click(f.btnJK_C)
-            Assert.Equal("G008M11,G008M12,G008M13", Found(f))
+            Assert.Equal("G008M11,G008M12,G008M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
             Click(f.btnJKZenki)
-            Assert.Equal("D003M11,D003M12,D003M13,G007M11,G007M12,G007M13", Found(f))
+            Assert.Equal("D003M11,D003M12,D003M13,G007M11,G007M12,G007M13", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S11 faculty: the whole 医療系, then 理工系 / 工学・情報.
     <Fact>
     Public Sub S11_Faculty()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage7
             Assert.Equal("理工系,医療系", Items(f.cmbJKKeitou))
             f.cmbJKKeitou.SelectedItem = "医療系"
             Click(f.btnJKGakubu)
-            Assert.Equal("D003M11,D003M12,D003M13,G008M11,G008M12,G008M13", Found(f))
+            Assert.Equal("D003M11,D003M12,D003M13,G008M11,G008M12,G008M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
             f.cmbJKKeitou.SelectedItem = "理工系"
             f.cmbJKBunya.SelectedItem = "工学・情報"
             Click(f.btnJKGakubu)
-            Assert.Equal("D002M11,D002M12,G006M11,G006M12", Found(f))
+            Assert.Equal("D002M11,D002M12,G006M11,G006M12", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S12 university by kana: the whole さ行, then か行 / き.
     <Fact>
     Public Sub S12_UniversityByKana()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage6
             f.cmbJKKanaGyou.SelectedItem = "さ行"
             Click(f.btnJKDaigaku)
-            Assert.Equal("D004M11,G007M11,G007M12,G007M13,G008M11,G008M12,G008M13", Found(f))
+            Assert.Equal("D004M11,G007M11,G007M12,G007M13,G008M11,G008M12,G008M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
             f.cmbJKKanaGyou.SelectedItem = "か行"
             f.cmbJKKana.SelectedItem = "き"
             Click(f.btnJKDaigaku)
-            Assert.Equal("D003M11,D003M12,D003M13", Found(f))
+            Assert.Equal("D003M11,D003M12,D003M13", Codes(f.dgResult))
         End Using
     End Sub
 
     ' S13 region: the whole 関東, then 近畿 / 大阪府.
     <Fact>
     Public Sub S13_Region()
-        Using w As New DialogWatcher, f As frmMain = Start()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.TabCtrKensakuJoken.SelectedTab = f.TabPage5
             Assert.Equal("関東,近畿", Items(f.cmbJKchiiki))
             f.cmbJKchiiki.SelectedItem = "関東"
             Click(f.btnTiiki)
-            Assert.Equal("D002M11,D002M12,D004M11,G007M11,G007M12,G007M13", Found(f))
+            Assert.Equal("D002M11,D002M12,D004M11,G007M11,G007M12,G007M13", Codes(f.dgResult))
             Click(f.btnClearJoken)
             f.cmbJKchiiki.SelectedItem = "近畿"
             f.cmbJKTodoufuken.SelectedItem = "大阪府"
             Click(f.btnTiiki)
-            Assert.Equal("G006M11,G006M12", Found(f))
+            Assert.Equal("G006M11,G006M12", Codes(f.dgResult))
         End Using
     End Sub
 

@@ -75,7 +75,7 @@ Public Class SearchTests
             f.rdoHidukeJun.Checked = True
             Assert.Equal("面積,確率,接線", Items(f.cboFreeWord))
             f.rdo50OnJun.Checked = True
-            Assert.Equal("接線,確率,面積", Items(f.cboFreeWord))
+            Assert.Equal("確率,接線,面積", Items(f.cboFreeWord))
         End Using
     End Sub
 

@@ -179,6 +179,7 @@ Namespace Global.System.Data.OleDb
             SqliteFunction.RegisterFunction(GetType(JetIsNull))
             SqliteFunction.RegisterFunction(GetType(JetStr))
             SqliteFunction.RegisterFunction(GetType(JetRound))
+            SqliteFunction.RegisterFunction(GetType(JetCollation))
             m_bRegistered = True
         End Sub
 
@@ -239,7 +240,25 @@ Namespace Global.System.Data.OleDb
             ' A saved query (view) named in FROM: its own FROM clause stands in its place, so the
             ' names of its tables can be used in the SELECT list and WHERE.
             s = Regex.Replace(s, "\bFROM\s+([^\s,()]+)", Function(m) ViewFrom(m, oConn), RegexOptions.IgnoreCase)
+            ' Jet sorts text in the Japanese order: every ORDER BY term gets the JET collation.
+            s = Regex.Replace(s, "\bORDER\s+BY\s+(.+)$", AddressOf OrderCollate, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Return s
+        End Function
+
+        Private Function OrderCollate(ByVal m As Match) As String
+            Dim sTerms As New Collections.Generic.List(Of String)
+            Dim iDepth As Integer = 0
+            Dim iStart As Integer = 0
+            Dim sList As String = m.Groups(1).Value & ","
+            For i As Integer = 0 To sList.Length - 1
+                If sList(i) = "("c Then iDepth += 1
+                If sList(i) = ")"c Then iDepth -= 1
+                If sList(i) = ","c AndAlso iDepth = 0 Then
+                    sTerms.Add(Regex.Replace(sList.Substring(iStart, i - iStart), "^(.*?)(\s+(ASC|DESC))?(\s*)$", "$1 COLLATE JET$2$4", RegexOptions.IgnoreCase Or RegexOptions.Singleline))
+                    iStart = i + 1
+                End If
+            Next
+            Return "ORDER BY " & String.Join(",", sTerms)
         End Function
 
         Private Function DateLiteral(ByVal m As Match) As String
@@ -343,6 +362,15 @@ Namespace Global.System.Data.OleDb
             Public Overrides Function Invoke(ByVal args() As Object) As Object
                 If IsDBNull(args(0)) OrElse args(0) Is Nothing Then Return DBNull.Value
                 Return Math.Round(Convert.ToDouble(args(0), CultureInfo.InvariantCulture), CInt(args(1)), MidpointRounding.ToEven)
+            End Function
+        End Class
+
+        ' Text in the Japanese sort order of Jet: kana in 50音 order, kanji by reading (JIS order).
+        <SqliteFunction(Name:="JET", FuncType:=FunctionType.Collation)>
+        Friend Class JetCollation
+            Inherits SqliteFunction
+            Public Overrides Function Compare(ByVal s1 As String, ByVal s2 As String) As Integer
+                Return CultureInfo.GetCultureInfo("ja-JP").CompareInfo.Compare(s1, s2)
             End Function
         End Class
 

@@ -16,8 +16,8 @@ Public Class SearchTests
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(ChrW(13))})
     End Sub
 
-    Private Shared Function Items(c As ComboBox) As String
-        Return String.Join(",", From o As Object In c.Items Select CStr(o))
+    Private Shared Function Items(list As IEnumerable) As String
+        Return String.Join(",", From o As Object In list Select CStr(o))
     End Function
 
     ' S1: free word in the memo, Enter in cboFreeWord; the word is saved in KeyIndex and only the
@@ -73,9 +73,9 @@ Public Class SearchTests
     Public Sub S1b_KeywordListOrder()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.rdoHidukeJun.Checked = True
-            Assert.Equal("面積,確率,接線", Items(f.cboFreeWord))
+            Assert.Equal("面積,確率,接線", Items(f.cboFreeWord.Items))
             f.rdo50OnJun.Checked = True
-            Assert.Equal("確率,接線,面積", Items(f.cboFreeWord))
+            Assert.Equal("確率,接線,面積", Items(f.cboFreeWord.Items))
         End Using
     End Sub
 
@@ -125,11 +125,12 @@ Public Class SearchTests
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage2
             f.rdoKamoku_1.Checked = True
-            Assert.Equal({"方程式と不等式"}, f.lboxJKDaibunrui.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+            Assert.Equal("方程式と不等式", Items(f.lboxJKDaibunrui.Items))
             f.lboxJKDaibunrui.SelectedIndex = 0
             Click(f.btnJKMondaiNaiyou)
             Assert.Equal("D001M11,D001M12,D001M13,D003M12,D004M11,G006M12,G007M11,G007M13,G008M11,G008M12", Codes(f.dgResult))
             f.lboxJKCyubunrui.SelectedItem = "二次方程式"
+            Assert.Equal("解の公式,判別式", Items(f.lboxJKSyoubunrui.Items))
             f.chkJKMondaiNaiyouNot.Checked = True
             Click(f.btnJKMondaiNaiyou)
             Assert.Equal("D001M13,G007M13,G008M11", Codes(f.dgResult))
@@ -194,7 +195,7 @@ Public Class SearchTests
     Public Sub S11_Faculty()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage7
-            Assert.Equal("理工系,医療系", Items(f.cmbJKKeitou))
+            Assert.Equal("理工系,医療系", Items(f.cmbJKKeitou.Items))
             f.cmbJKKeitou.SelectedItem = "医療系"
             Click(f.btnJKGakubu)
             Assert.Equal("D003M11,D003M12,D003M13,G008M11,G008M12,G008M13", Codes(f.dgResult))
@@ -227,7 +228,7 @@ Public Class SearchTests
     Public Sub S13_Region()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage5
-            Assert.Equal("関東,近畿", Items(f.cmbJKchiiki))
+            Assert.Equal("関東,近畿", Items(f.cmbJKchiiki.Items))
             f.cmbJKchiiki.SelectedItem = "関東"
             Click(f.btnTiiki)
             Assert.Equal("D002M11,D002M12,D004M11,G007M11,G007M12,G007M13", Codes(f.dgResult))

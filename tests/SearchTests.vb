@@ -68,7 +68,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' S1b: the keyword list newest first or in kana order.
+    ' S1b: the keyword list newest first, or in 50音 order as Jet sorts it (kanji by reading).
     <Fact>
     Public Sub S1b_KeywordListOrder()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()

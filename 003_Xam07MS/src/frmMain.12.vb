@@ -358,7 +358,7 @@ Partial Public Class frmMain
             '-------------------------------------------------------------
             '   ＳＴ：編集結果ペインから行がクリックされていないとき、
             '-------------------------------------------------------------
-            If -1 = CInt(pv_sDropDownRow) Or -1 < CInt(pv_sDropDownCol) Then
+            If -1 = CInt(pv_sDropDownRow) Or -1 = CInt(pv_sDropDownCol) Then
                 Application.DoEvents()      '   8.8.12
                 Exit Sub
             End If

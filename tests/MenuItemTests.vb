@@ -41,7 +41,7 @@ Public Class MenuItemTests
     ' S36, S37: the history exported to CSV imports back into the history tree as new sets.
     <Fact>
     Public Sub HistoryExportImportsBackIntoTree()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCsv As String = Path.Combine(Sandbox.Root, "history.csv")
         File.Delete(sCsv)
         Try
@@ -64,7 +64,7 @@ Public Class MenuItemTests
     ' S38: the search results are written as CSV without the check column; over 1000 rows are refused.
     <Fact>
     Public Sub ResultExportWritesTheListedRows()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCsv As String = Path.Combine(Sandbox.Root, "result.csv")
         File.Delete(sCsv)
         Try
@@ -94,7 +94,7 @@ Public Class MenuItemTests
     ' S43 File > 終了 closes the main window.
     <Fact>
     Public Sub ExitClosesMainWindow()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Ctl(Of MenuItem)(f, "MenuExit").PerformClick()
         Assert.True(f.IsDisposed)
     End Sub
@@ -107,7 +107,7 @@ Public Class MenuItemTests
     <InlineData("MenuFOpenIchitaro", "Data2006/Ichitaro", "zz.jtd")>
     <InlineData("MenuFOpenLib", "Temp/Word", "zz.dot")>
     Public Sub FileOpenOpensTheChosenFile(ByVal sMenu As String, ByVal sDir As String, ByVal sName As String)
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sFile As String = Path.Combine(Sandbox.InstallDir, sDir, sName)
         Dim sInitDir As String = Nothing
         MakeRecorder(sFile, sMenu)
@@ -132,7 +132,7 @@ Public Class MenuItemTests
     ' S43 Tools > 問題データのインストール starts the copy tool beside the menu.
     <Fact>
     Public Sub InstallDataStartsCopyTool()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         MakeRecorder(Path.Combine(Sandbox.InstallDir, "XamCopyTool.exe"), "XamCopyTool")
         Try
             Ctl(Of MenuItem)(f, "MenuTInstData").PerformClick()
@@ -150,7 +150,7 @@ Public Class MenuItemTests
     <InlineData("MenuHTut", "HtmlFiles/tutorial/index.htm", "ファイル(index.htm)が見つかりません")>
     <InlineData("MenuHPDFManual", "ManualXam07.pdf", "マニュアルファイル(ManualXam07.pdf)が見つかりません")>
     Public Sub HelpItemStartsItsFile(ByVal sMenu As String, ByVal sFile As String, ByVal sMsg As String)
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         sFile = Path.Combine(Sandbox.InstallDir, sFile)
         File.Delete(sFile)
         Try
@@ -171,7 +171,7 @@ Public Class MenuItemTests
     ' folder, so a recorder at that relative path sees the start.
     <Fact>
     Public Sub UserPageStartsInfoUrl()
-        Dim f As frmMain = StartMain()
+        Dim f As frmMain = Sandbox.OpenMain()
         Dim sCwd As String = Environment.CurrentDirectory
         Try
             Environment.CurrentDirectory = Sandbox.Root

@@ -4,39 +4,17 @@ Imports Xam07M_S
 ' S28-S30 the test tray, S32-S35 the history tree.
 Public Class TrayHistoryTests
 
-    Private Shared Sub SetField(ByVal f As frmMain, ByVal sName As String, ByVal value As Object)
-        GetType(frmMain).GetField(sName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, value)
-    End Sub
-
-    ' Index of the row whose question code (column 21) is sCode.
-    Private Shared Function RowOf(ByVal grid As DataGrid, ByVal sCode As String) As Integer
-        Dim t As DataTable = Sandbox.GridRows(grid)
-        For i As Integer = 0 To t.Rows.Count - 1
-            If CStr(t.Rows(i)(21)) = sCode Then Return i
-        Next
-        Return -1
-    End Function
-
-    ' The question codes of a grid's rows, in order.
-    Private Shared Function Codes(ByVal grid As DataGrid) As String
-        Dim l As New List(Of String)
-        For Each r As DataRow In Sandbox.GridRows(grid).Rows
-            l.Add(CStr(r(21)))
-        Next
-        Return String.Join(",", l)
-    End Function
-
     ' A mouse press on a cell of a row, and its release on upRow, through the grid's handlers.
     Private Shared Sub ClickRow(ByVal f As frmMain, ByVal grid As DataGrid, ByVal iRow As Integer, ByVal button As MouseButtons, Optional ByVal upRow As Integer = -1)
         Dim r As Rectangle = grid.GetCellBounds(iRow, 2)
-        Sandbox.Raise(f, grid.Name & "_MouseDown", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + 3, 0))
+        Run(f, grid.Name & "_MouseDown", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + 3, 0))
         If upRow >= 0 Then r = grid.GetCellBounds(upRow, 2)
-        Sandbox.Raise(f, grid.Name & "_MouseUp", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + 3, 0))
+        Run(f, grid.Name & "_MouseUp", grid, New MouseEventArgs(button, 1, r.X + 3, r.Y + 3, 0))
     End Sub
 
     Private Shared Sub PressNode(ByVal f As frmMain, ByVal node As TreeNode, ByVal button As MouseButtons)
         Dim b As Rectangle = node.Bounds
-        Sandbox.Raise(f, "tvHistory_MouseDown", f.tvHistory, New MouseEventArgs(button, 1, b.X + 2, b.Y + 2, 0))
+        Run(f, "tvHistory_MouseDown", f.tvHistory, New MouseEventArgs(button, 1, b.X + 2, b.Y + 2, 0))
     End Sub
 
     ' S28: checked rows go to the tray through btnPutTray; an unedited row is refused with its
@@ -63,19 +41,19 @@ Public Class TrayHistoryTests
             ' the drag: a press on the row, then the drop that the move starts
             Dim iRow As Integer = RowOf(f.dgResult, "G005M11")
             Dim r As Rectangle = f.dgResult.GetCellBounds(iRow, 2)
-            Sandbox.Raise(f, "dgResult_MouseDown", f.dgResult, New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0))
-            SetField(f, "pv_sWhichDragFrom", "Result")
+            Run(f, "dgResult_MouseDown", f.dgResult, New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0))
+            SetFld(f, "pv_sWhichDragFrom", "Result")
             Dim drop As New DragEventArgs(New DataObject(DataFormats.Text, CStr(iRow)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)
-            Sandbox.Raise(f, "dgWel_DragDrop", f.dgWel, drop)
+            Run(f, "dgWel_DragDrop", f.dgWel, drop)
             ClickRow(f, f.dgResult, RowOf(f.dgResult, "G005M13"), MouseButtons.Left)
-            Sandbox.Raise(f, "dgResult_DoubleClick", f.dgResult, EventArgs.Empty)
+            Run(f, "dgResult_DoubleClick", f.dgResult, EventArgs.Empty)
             ClickRow(f, f.dgResult, RowOf(f.dgResult, "D001M12"), MouseButtons.Right)
             f.conMenuResult_TrayIn.PerformClick()
             Assert.Equal("G005M11,G005M13,D001M12", Codes(f.dgWel))
             Assert.Empty(w.Messages)
             ClickRow(f, f.dgResult, iRow, MouseButtons.Left)
-            SetField(f, "pv_sWhichDragFrom", "Result")
-            Sandbox.Raise(f, "dgWel_DragDrop", f.dgWel, drop)
+            SetFld(f, "pv_sWhichDragFrom", "Result")
+            Run(f, "dgWel_DragDrop", f.dgWel, drop)
             ClickRow(f, f.dgResult, RowOf(f.dgResult, "G006M12"), MouseButtons.Right)
             f.conMenuResult_TrayIn.PerformClick()
             Assert.Equal({mdlCommon.MSG_ERREXISTWEL, mdlCommon.pb_csMsg_12}, w.Messages)
@@ -125,7 +103,7 @@ Public Class TrayHistoryTests
             f.conMenuTrVw_Kakunou.PerformClick()
             Assert.Equal("G005M11,G007M11", Codes(f.dgWel))
             PressNode(f, tv.Nodes(0).Nodes(0).Nodes(0), MouseButtons.Left)
-            Sandbox.Raise(f, "tvHistory_DoubleClick", tv, EventArgs.Empty)
+            Run(f, "tvHistory_DoubleClick", tv, EventArgs.Empty)
             Assert.Equal("G005M11,G007M11,D001M11", Codes(f.dgWel))
             Assert.Equal("有", CStr(Sandbox.GridRows(f.dgWel).Rows(2)(1)))
             Assert.Empty(w.Messages)
@@ -142,8 +120,8 @@ Public Class TrayHistoryTests
                 tv.ExpandAll()
                 Dim node As TreeNode = tv.Nodes(1).Nodes(0)
                 PressNode(f, node, MouseButtons.Right)
-                Sandbox.Raise(f, "tvHistory_BeforeLabelEdit", tv, New NodeLabelEditEventArgs(node))
-                Sandbox.Raise(f, "tvHistory_AfterLabelEdit", tv, New NodeLabelEditEventArgs(node, "微積テスト"))
+                Run(f, "tvHistory_BeforeLabelEdit", tv, New NodeLabelEditEventArgs(node))
+                Run(f, "tvHistory_AfterLabelEdit", tv, New NodeLabelEditEventArgs(node, "微積テスト"))
                 node.Text = "微積テスト"    ' the tree takes the new label once the edit event has passed
                 Assert.Equal("2", Sandbox.Sql("Index.mdb", "SELECT COUNT(*) FROM TestLogIndex WHERE SetName='微積テスト'"))
                 PressNode(f, tv.Nodes(1).Nodes(0).Nodes(1), MouseButtons.Right)

@@ -10,7 +10,6 @@ Public Class MakeTestTests
     Public Sub MakeTestBuildsDocumentAndRecordsSet()
         Sandbox.Ensure()
         Sandbox.Install()
-        Dim messages As New List(Of String)
         Dim out As New StringWriter
         Dim oldOut As TextWriter = Console.Out
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -21,13 +20,10 @@ Public Class MakeTestTests
             f.btnPutTray.PerformClick()
             w.OnForm = Sub(frm As Form)
                            w.OnForm = Nothing
-                           Using w2 As New DialogWatcher
-                               frm.Controls("txtSetName").Text = ""
-                               CType(frm.Controls("btnOK"), Button).PerformClick()
-                               frm.Controls("txtSetName").Text = "S31テスト"
-                               CType(frm.Controls("btnOK"), Button).PerformClick()
-                               messages.AddRange(w2.Messages)
-                           End Using
+                           frm.Controls("txtSetName").Text = ""
+                           CType(frm.Controls("btnOK"), Button).PerformClick()
+                           frm.Controls("txtSetName").Text = "S31テスト"
+                           CType(frm.Controls("btnOK"), Button).PerformClick()
                        End Sub
             Console.SetOut(out)
             Try
@@ -36,7 +32,7 @@ Public Class MakeTestTests
                 Console.SetOut(oldOut)
             End Try
 
-            Assert.Equal({mdlCommon.pb_csMsg_14}, messages.ToArray())
+            Assert.Equal({mdlCommon.pb_csMsg_14}, w.Messages.ToArray())
             Dim sDoc As String = out.ToString()
             Dim sParts() As String = {"【問題１】" & vbCrLf & "D001M10　2003年度", "さいころを2回", _
                                       "【問題２】" & vbCrLf & "G005M11　2006年度", "放物線 y=x^2", _

@@ -6,7 +6,7 @@ Public Class OptionTests
 
     ' S39: MenuTOption shows the settings; OK with no year ticked says so and brings the year page
     ' to the front; OK then saves, reads back and, the years having changed, offers the restart.
-    <Fact(Skip:="frmOption comes up disabled under Mono (Enabled False once shown), so OK does nothing")>
+    <Fact>
     Public Sub OptionShowsSavesAndOffersRestart()
         Try
             Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()

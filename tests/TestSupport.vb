@@ -116,7 +116,9 @@ Public NotInheritable Class DialogWatcher
                 If target Is Nothing Then target = buttons(0)
                 target.PerformClick()
                 Exit For
-            ElseIf f.Modal AndAlso f.Visible AndAlso OnForm IsNot Nothing AndAlso Not pv_Busy.Contains(f) Then
+            ElseIf f.Modal AndAlso f.Visible AndAlso OnForm IsNot Nothing AndAlso Not pv_Busy.Contains(f) _
+                    AndAlso CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) Then
+                ' (Mono's flag for a form whose Load has finished and Shown was raised)
                 ' Run outside this tick, so a message box that the handling opens is answered too.
                 Dim target As Form = f
                 pv_Busy.Add(target)

@@ -372,12 +372,12 @@ Partial Module mdlCommon
                 ' The "ichitaro" match ignores letter case. Any other value, or Nothing, falls
                 ' back to the Word .dot templates.
                 If sWpApp.ToLower = "ichitaro" Then
-                    sFilePath = sTempDir & "\ICHITARO\*.jtt"
+                    sFilePath = sTempDir & "\Ichitaro\*.jtt"
                 Else
-                    sFilePath = sTempDir & "\word\*.dot"
+                    sFilePath = sTempDir & "\Word\*.dot"
                 End If
             Else
-                sFilePath = sTempDir & "\word\*.dot"
+                sFilePath = sTempDir & "\Word\*.dot"
             End If
 
             ' Dir with a pattern starts the search, and each Dir() without arguments returns the

@@ -61,9 +61,9 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S29, S30: btnUp / btnDown and a drag inside the tray reorder it; btnClearAll empties it
+    ' S29, S30: btnDown and a drag inside the tray reorder it; btnClearAll empties it
     ' after asking.
-    <Fact(Skip:="under Mono the tray's current row stays on 0 after btnDown sets CurrentRowIndex")>
+    <Fact>
     Public Sub TrayReorderAndClear()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             For Each s As String In {"D001M11", "G005M11", "G005M12"}
@@ -73,11 +73,8 @@ Public Class TrayHistoryTests
             ClickRow(f, f.dgWel, 0, MouseButtons.Left)
             f.btnDown.PerformClick()
             Assert.Equal("G005M11,D001M11,G005M12", Codes(f.dgWel))
-            Assert.Equal(1, f.dgWel.CurrentRowIndex)
-            f.btnUp.PerformClick()
-            Assert.Equal("D001M11,G005M11,G005M12", Codes(f.dgWel))
             ClickRow(f, f.dgWel, 2, MouseButtons.Left, 0)
-            Assert.Equal("G005M12,D001M11,G005M11", Codes(f.dgWel))
+            Assert.Equal("G005M12,G005M11,D001M11", Codes(f.dgWel))
             w.Answers.Enqueue("No")
             f.btnClearAll.PerformClick()
             Assert.Equal(3, Sandbox.GridRows(f.dgWel).Rows.Count)

@@ -560,6 +560,8 @@ Partial Public Class frmMain
                 '********************************************************
                 '   ・テストトレイのテーブルに、指定の問題を追加
                 '********************************************************
+                ' 行の追加中はグリッドから外しておき、追加後に結び直す
+                dgWel.SetDataBinding(Nothing, "")
                 oTrayDataTable.Rows.Add(New Object() {True,
                                                          sFiles(1),
                                                          sFiles(2),

@@ -59,7 +59,9 @@ Partial Public Class frmMain
                                 ' The values must follow the column order of the table bound to
                                 ' dgWel, 25 in all. The same list appears in the single-item
                                 ' branch, so change both together.
+                                dgWel.SetDataBinding(Nothing, "")
                                 dtResult.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
+                                dgWel.SetDataBinding(ds, "t_Wel")
                             End With
                         ElseIf LBound(sFullPath) < UBound(sFullPath) Then
                             If bSameItem = False Then
@@ -82,7 +84,9 @@ Partial Public Class frmMain
                     End If
                     If CheckDoubleBooking(strctHis.sDaimonNo) Then
                         With strctHis
+                            dgWel.SetDataBinding(Nothing, "")
                             dtResult.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
+                            dgWel.SetDataBinding(ds, "t_Wel")
                         End With
                     Else
                         MsgBox("すでに追加されています。", MsgBoxStyle.Exclamation, "メッセージ")

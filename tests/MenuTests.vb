@@ -4,7 +4,7 @@ Imports XamMenu2007
 
 ''' <summary>
 ''' The start menu on the sample install. btnExit and a successful subject launch end the process
-''' with End, so they cannot run inside the test process; the tests reach what comes before it.
+''' with End, so those two run the menu in a process of its own.
 ''' </summary>
 Public Class MenuTests
 
@@ -102,6 +102,57 @@ Public Class MenuTests
         Finally
             IO.File.Delete(target)
         End Try
+    End Function
+
+    ' M6: btnExit closes the menu and ends its process (run in a process of its own, since End
+    ' ends the process that runs it).
+    <Fact>
+    Public Sub ExitEndsTheMenu()
+        Assert.Equal("", ClickInOwnProcess("btnExit"))
+    End Sub
+
+    ' M3: btn_M_on starts DIR/Mathematics/Xam07M_S.exe and the menu ends.
+    <Fact>
+    Public Sub LaunchStartsSubjectAndEnds()
+        Sandbox.Ensure()
+        Dim exe As String = Path.Combine(Sandbox.InstallDir, "Mathematics", "Xam07M_S.exe")
+        Dim mark As String = Path.Combine(Sandbox.Root, "subject.started")
+        IO.File.WriteAllText(exe, "#!/bin/sh" & vbLf & "touch """ & mark & """" & vbLf)
+        Process.Start("chmod", "+x """ & exe & """").WaitForExit()
+        Try
+            Assert.Equal("", ClickInOwnProcess("btn_M_on"))
+            Assert.True(IO.File.Exists(mark))
+        Finally
+            Sandbox.Install()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Builds a small driver beside the installed menu (mcs, with the menu's own config), shows the
+    ''' menu in its own process, clicks the button and returns what the process printed after the
+    ''' click: nothing when the menu ended the process.
+    ''' </summary>
+    Private Function ClickInOwnProcess(button As String) As String
+        Sandbox.Ensure()
+        Dim driver As String = Path.Combine(Sandbox.InstallDir, "menuclick")
+        If Not IO.File.Exists(driver & ".exe") Then
+            IO.File.WriteAllText(driver & ".cs", "class D { static void Main(string[] a) { var f = new XamMenu2007.frmMenu(); f.Show();" &
+                " System.Windows.Forms.Application.DoEvents(); ((System.Windows.Forms.Button)f.Controls[a[0]]).PerformClick();" &
+                " System.Console.Write(""still running""); } }")
+            Process.Start("mcs", "-out:""" & driver & ".exe"" -r:""" & Path.Combine(Sandbox.InstallDir, "XamMenu2007.exe") & """ -r:System.Windows.Forms """ & driver & ".cs""").WaitForExit()
+            IO.File.Copy(Path.Combine(Sandbox.InstallDir, "XamMenu2007.exe.config"), driver & ".exe.config", True)
+        End If
+        Dim psi As New ProcessStartInfo("mono", """" & driver & ".exe"" " & button)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p As Process = Process.Start(psi)
+            If Not p.WaitForExit(30000) Then
+                p.Kill()
+                Return "did not end"
+            End If
+            Assert.Equal(0, p.ExitCode)
+            Return p.StandardOutput.ReadToEnd()
+        End Using
     End Function
 
 End Class

@@ -111,28 +111,42 @@ Public Class MenuTests
         Assert.Equal("", ClickInOwnProcess("btnExit"))
     End Sub
 
-    ' M3: btn_M_on starts DIR/Mathematics/Xam07M_S.exe and the menu ends.
+    ' M3: btn_M_on starts the installed DIR/Mathematics/Xam07M_S.exe and the menu ends; the
+    ' started program is still running its main window some seconds later.
     <Fact>
     Public Sub LaunchStartsSubjectAndEnds()
-        Sandbox.Ensure()
-        Dim exe As String = Path.Combine(Sandbox.InstallDir, "Mathematics", "Xam07M_S.exe")
-        Dim mark As String = Path.Combine(Sandbox.Root, "subject.started")
-        IO.File.WriteAllText(exe, "#!/bin/sh" & vbLf & "touch """ & mark & """" & vbLf)
-        Process.Start("chmod", "+x """ & exe & """").WaitForExit()
-        Try
-            Assert.Equal("", ClickInOwnProcess("btn_M_on"))
-            Assert.True(IO.File.Exists(mark))
-        Finally
-            Sandbox.Install()
-        End Try
+        Dim sPid As String = Nothing, sLater As String = Nothing
+        Assert.Equal("", ClickInOwnProcess("btn_M_on", Sub()
+                                                             For i As Integer = 1 To 100
+                                                                 sPid = SubjectPid()
+                                                                 If sPid IsNot Nothing Then Exit For
+                                                                 Thread.Sleep(100)
+                                                             Next
+                                                             Thread.Sleep(10000)
+                                                             sLater = SubjectPid()
+                                                             If sLater IsNot Nothing Then Process.GetProcessById(CInt(sLater)).Kill()
+                                                         End Sub))
+        Assert.NotNull(sPid)
+        Assert.Equal(sPid, sLater)
     End Sub
+
+    ''' <summary>The id of a live process running the installed Xam07M_S.exe, or Nothing.</summary>
+    Private Function SubjectPid() As String
+        For Each d As String In Directory.GetDirectories("/proc")
+            Try
+                If IO.File.ReadAllText(Path.Combine(d, "cmdline")).Contains("Xam07M_S.exe") Then Return Path.GetFileName(d)
+            Catch ex As IOException
+            End Try
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' Builds a small driver beside the installed menu (mcs, with the menu's own config), shows the
     ''' menu in its own process, clicks the button and returns what the process printed after the
-    ''' click: nothing when the menu ended the process.
+    ''' click: nothing when the menu ended the process. afterExit runs once the menu has ended.
     ''' </summary>
-    Private Function ClickInOwnProcess(button As String) As String
+    Private Function ClickInOwnProcess(button As String, Optional afterExit As Action = Nothing) As String
         Sandbox.Ensure()
         Dim driver As String = Path.Combine(Sandbox.InstallDir, "menuclick")
         If Not IO.File.Exists(driver & ".exe") Then
@@ -151,6 +165,7 @@ Public Class MenuTests
                 Return "did not end"
             End If
             Assert.Equal(0, p.ExitCode)
+            If afterExit IsNot Nothing Then afterExit()
             Return p.StandardOutput.ReadToEnd()
         End Using
     End Function

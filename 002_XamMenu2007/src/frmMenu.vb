@@ -465,8 +465,8 @@ Public Class frmMenu
                 ' The path is InstallDirMain, then NameEN, then \Xam07, the code and _S.exe. For
                 ' index 1 that is <InstallDirMain>Mathematics\Xam07M_S.exe. InstallDirMain is
                 ' joined without a separator here.
-                System.Diagnostics.Process.Start(pv_sInitInstallDirMain _
-                         & strctSubject(iSubjectNum).sSubjectNameEN & "\Xam07" & strctSubject(iSubjectNum).sSubjectCode & "_S.exe")
+                System.Diagnostics.Process.Start(System.IO.Path.GetFullPath(pv_sInitInstallDirMain _
+                         & strctSubject(iSubjectNum).sSubjectNameEN & "\Xam07" & strctSubject(iSubjectNum).sSubjectCode & "_S.exe"))
                 ' Once the subject program starts, the menu closes and the process ends.
                 Me.Close()
                 End

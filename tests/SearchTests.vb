@@ -207,7 +207,8 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S12 university by kana: the whole さ行, then か行 / き.
+    ' S12 university by kana: the whole さ行, then か行 / き, then the whole あ行 (関西大学 filed
+    ' under お for this test).
     <Fact>
     Public Sub S12_UniversityByKana()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -220,6 +221,15 @@ Public Class SearchTests
             f.cmbJKKana.SelectedItem = "き"
             Click(f.btnJKDaigaku)
             Assert.Equal("D003M11,D003M12,D003M13", Codes(f.dgResult))
+            Sandbox.Sql("Index.mdb", "UPDATE UnivIndex SET AiueoCode=105 WHERE UnivCode=7")
+            Try
+                Click(f.btnClearJoken)
+                f.cmbJKKanaGyou.SelectedItem = "あ行"
+                Click(f.btnJKDaigaku)
+                Assert.Equal("G006M11,G006M12", Codes(f.dgResult))
+            Finally
+                Sandbox.Install()
+            End Try
         End Using
     End Sub
 

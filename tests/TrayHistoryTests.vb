@@ -89,7 +89,7 @@ Public Class TrayHistoryTests
     End Sub
 
     ' S32, S33: the history tree shows date -> set -> question from TestLogIndex; a set goes back
-    ' into the tray through the context menu, a question through a double click.
+    ' into the tray through the context menu with its memo, a question through a double click.
     <Fact>
     Public Sub HistoryTreeAndBackIntoTray()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -102,6 +102,7 @@ Public Class TrayHistoryTests
             PressNode(f, tv.Nodes(1).Nodes(0), MouseButtons.Right)
             f.conMenuTrVw_Kakunou.PerformClick()
             Assert.Equal("G005M11,G007M11", Codes(f.dgWel))
+            Assert.Equal({"積分の計算", ">2006年"}, {CStr(Sandbox.GridRows(f.dgWel).Rows(0)(20)), CStr(Sandbox.GridRows(f.dgWel).Rows(0)(24))})
             PressNode(f, tv.Nodes(0).Nodes(0).Nodes(0), MouseButtons.Left)
             Run(f, "tvHistory_DoubleClick", tv, EventArgs.Empty)
             Assert.Equal("G005M11,G007M11,D001M11", Codes(f.dgWel))

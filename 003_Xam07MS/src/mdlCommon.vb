@@ -762,12 +762,12 @@ Partial Module mdlCommon
         End If
 
         If bFlag = True Then
-            ' Only row 0 of T_Daigaku is used. The value 101 is matched exactly. With bFlag,
-            ' any other value is cut to its first digit and compared with the second-to-last
-            ' digit of AiueoCode: a value of 23 gives "LEFT(RIGHT(UnivIndex.AiueoCode,2),1) =
-            ' 2", which matches an AiueoCode such as 121 or 125.
+            ' Only row 0 of T_Daigaku is used. With bFlag, the value is cut to its first digit
+            ' and compared with the second-to-last digit of AiueoCode (the row digit): a value
+            ' of 23 gives "LEFT(RIGHT(UnivIndex.AiueoCode,2),1) = 2", which matches an AiueoCode
+            ' such as 21 or 25. The あ行 codes 101 to 105 have the row digit 0.
             If T_Daigaku.Rows(0).Item(0) = 101 Then
-                pb_sSQLstringWhere &= "UnivIndex.AiueoCode = 101"
+                pb_sSQLstringWhere &= "LEFT(RIGHT(UnivIndex.AiueoCode,2),1) = 0"
             Else
                 pb_sSQLstringWhere &= "LEFT(RIGHT(UnivIndex.AiueoCode,2),1) = " & Left(CStr(T_Daigaku.Rows(0).Item(0)), 1)
             End If

@@ -234,8 +234,8 @@ Namespace Global.System.Data.OleDb
             s = Regex.Replace(s, "\b(LEFT|RIGHT|ISNULL|STR|ROUND)\s*\(", Function(m) "JET" & m.Groups(1).Value.ToUpperInvariant() & "(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\bTrue\b", "1", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\bFalse\b", "0", RegexOptions.IgnoreCase)
-            ' Jet's "/" is always real division
-            s = s.Replace("/", "*1.0/")
+            ' Jet's "/" is always real division (not a "/" in a quoted #date# literal made above)
+            s = Regex.Replace(s, "'[^']*'|/", Function(m) If(m.Value = "/", "*1.0/", m.Value))
             s = CompareAsNumber(s)
             ' A saved query (view) named in FROM: its own FROM clause stands in its place, so the
             ' names of its tables can be used in the SELECT list and WHERE.

@@ -3,10 +3,12 @@ Imports Xam07M_S
 ' S14-S20: the condition trail, browsing, checking, preview, memo and panes of the main window.
 Public Class MainViewTests
 
-    ' S14: a click on a trail column jumps to that step; back, forward, and back from the second page.
+    ' S14: a click on a trail column jumps to that step (after a click on the empty tray; the clicks
+    ' reach the grids as real clicks do); back, forward, and back from the second page.
     <Fact>
     Public Sub BackForwardAndJumpInTheTrail()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            SendClick(f.dgWel, New Point(f.dgWel.Width \ 2, f.dgWel.Height \ 2))
             f.btnJKNendo2006.PerformClick()
             f.btnJKKousyuKouritu.PerformClick()
             Assert.Equal(2, mdlCommon.pb_iSearchTreeIndex)
@@ -14,9 +16,7 @@ Public Class MainViewTests
             Do Until f.grdSearchTree.HitTest(x, 5).Column = 1 Or x > f.grdSearchTree.Width
                 x += 1
             Loop
-            Dim header As New MouseEventArgs(MouseButtons.Left, 1, x + 2, 5, 0)
-            Run(f, "grdSearchTree_MouseDown", f.grdSearchTree, header)
-            Run(f, "grdSearchTree_MouseUp", f.grdSearchTree, header)
+            SendClick(f.grdSearchTree, New Point(x + 2, 5))
             Assert.Equal(1, mdlCommon.pb_iSearchTreeIndex)
             Assert.Equal(11, Sandbox.GridRows(f.dgResult).Rows.Count)
             f.btnJKBack.PerformClick()
@@ -60,7 +60,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S17: all rows checked and unchecked, and one row by the context menu.
+    ' S17: all rows checked and unchecked, one row by a click on its box, and one by the context menu.
     <Fact>
     Public Sub CheckRows()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -69,8 +69,9 @@ Public Class MainViewTests
             Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.True(CBool(r(0))))
             f.btnAllUnChecked.PerformClick()
             Assert.All(rows.Rows.Cast(Of DataRow), Sub(r) Assert.False(CBool(r(0))))
-            ClickCell(f, "dgResult", 2, 0)
+            SendClick(f.dgResult, CellPoint(f.dgResult, 2, 0))
             Assert.True(CBool(rows.Rows(2)(0)))
+            Assert.True(CheckShown(f.dgResult, 2, 0))
             ClickCell(f, "dgResult", 3, 5, MouseButtons.Right)
             f.conMenuResult_CheckOn.PerformClick()
             Assert.True(CBool(rows.Rows(3)(0)))

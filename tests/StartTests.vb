@@ -21,4 +21,49 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' S0: the splash is drawn before the main window's long load.
+    <Fact>
+    Public Sub SplashIsDrawnDuringTheLoad()
+        Sandbox.Ensure()
+        Using f As New frmMain
+            Dim splash As Form = CType(Fld(f, "pv_frmStartUp"), Form)
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                g.CopyFromScreen(splash.PointToScreen(New Point(splash.ClientSize.Width \ 2, 10)), Point.Empty, New Size(1, 1))
+                Assert.Equal(splash.BackColor.ToArgb(), bmp.GetPixel(0, 0).ToArgb())
+            End Using
+            splash.Close()
+        End Using
+    End Sub
+
+    ' S0: with a selected year's data folder missing, キャンセル in frmDataRef ends the program
+    ' cleanly (the installed program in a process of its own, clicked with the real pointer).
+    <Fact>
+    Public Sub DataFolderCancelEndsTheProgram()
+        Sandbox.Ensure()
+        Dim sDir As String = Path.Combine(Sandbox.InstallDir, "Data2003")
+        Directory.Move(sDir, sDir & ".away")
+        Try
+            Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Sandbox.InstallDir, "Mathematics", "Xam07M_S.exe") & """")
+            psi.UseShellExecute = False
+            psi.RedirectStandardError = True
+            Using p As Process = Process.Start(psi)
+                Dim sWindow As String = ""
+                For i As Integer = 1 To 150
+                    sWindow = XWindow("キャンセル")
+                    If sWindow <> "" Then Exit For
+                    Threading.Thread.Sleep(200)
+                Next
+                Xdo("mousemove --window " & sWindow & " 5 5 click 1")
+                Dim bEnded As Boolean = p.WaitForExit(30000)
+                If Not bEnded Then p.Kill()
+                Assert.True(bEnded)
+                Dim sErr As String = p.StandardError.ReadToEnd()
+                Assert.Equal(0, p.ExitCode)
+                Assert.DoesNotContain("Exception", sErr)
+            End Using
+        Finally
+            Directory.Move(sDir & ".away", sDir)
+        End Try
+    End Sub
+
 End Class

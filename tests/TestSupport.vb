@@ -209,6 +209,92 @@ Friend Module FormMembers
         Return String.Join(",", l)
     End Function
 
+    ''' <summary>
+    ''' A left click (iClicks = 2: a double click) at a point of a control, sent as the window messages
+    ''' of a real click: the control's own handling (focus, its mouse processing) runs, then the
+    ''' program's handlers.
+    ''' </summary>
+    Public Sub SendClick(c As Control, p As Point, Optional iClicks As Integer = 1)
+        Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", Flags)
+        Dim lParam As New IntPtr((p.Y << 16) Or (p.X And &HFFFF))
+        For Each iMsg As Integer In If(iClicks = 2, {&H201, &H202, &H203, &H202}, {&H201, &H202})
+            wndProc.Invoke(c, {Message.Create(c.Handle, iMsg, New IntPtr(If(iMsg = &H202, 0, 1)), lParam)})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The middle of a cell of a grid, in the grid's coordinates.</summary>
+    Public Function CellPoint(grid As DataGrid, iRow As Integer, iCol As Integer) As Point
+        Dim r As Rectangle = grid.GetCellBounds(iRow, iCol)
+        Return New Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
+    End Function
+
+    ''' <summary>Whether the screen shows a check mark in the middle of a cell.</summary>
+    Public Function CheckShown(grid As DataGrid, iRow As Integer, iCol As Integer) As Boolean
+        Sandbox.Pump(200)
+        Dim p As Point = grid.PointToScreen(CellPoint(grid, iRow, iCol))
+        Using bmp As New Bitmap(9, 9), g As Graphics = Graphics.FromImage(bmp)
+            g.CopyFromScreen(p.X - 4, p.Y - 4, 0, 0, bmp.Size)
+            For y As Integer = 0 To 8
+                For x As Integer = 0 To 8
+                    If bmp.GetPixel(x, y).GetBrightness() < 0.3 Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
+    ''' <summary>Runs xdotool (real X input) and returns its output.</summary>
+    Public Function Xdo(ByVal sArgs As String) As String
+        Dim psi As New ProcessStartInfo("xdotool", sArgs)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.StandardOutputEncoding = Text.Encoding.UTF8
+        Using p As Process = Process.Start(psi)
+            Dim sOut As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return sOut.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The X window named sName, or "" (xdotool's own search matches no Japanese name).</summary>
+    Public Function XWindow(ByVal sName As String) As String
+        Dim ids() As String = Xdo("search --name .").Split(ChrW(10))
+        Dim names() As String = Xdo("search --name . getwindowname %@").Split(ChrW(10))
+        Dim i As Integer = Array.IndexOf(names, sName)
+        Return If(i >= 0 AndAlso ids.Length = names.Length, ids(i), "")
+    End Function
+
+    ''' <summary>
+    ''' Drags with the real X pointer from a point of one control to a point of another, while this
+    ''' thread goes on handling window messages (the drag loop among them). A drag that still runs
+    ''' after the release (one that was started again) is cancelled with Escape.
+    ''' </summary>
+    Public Sub RealDrag(src As Control, pFrom As Point, dst As Control, pTo As Point)
+        Dim a As Point = src.PointToScreen(pFrom), b As Point = dst.PointToScreen(pTo)
+        Dim tPumped As Date = Now
+        Dim mover As New Threading.Thread(Sub()
+                                              Xdo("mousemove " & a.X & " " & a.Y & " mousedown 1")
+                                              For i As Integer = 1 To 6
+                                                  Threading.Thread.Sleep(150)
+                                                  Xdo("mousemove " & (a.X + (b.X - a.X) * i \ 6) & " " & (a.Y + (b.Y - a.Y) * i \ 6))
+                                              Next
+                                              Threading.Thread.Sleep(300)
+                                              Xdo("mouseup 1")
+                                              For i As Integer = 1 To 5
+                                                  Threading.Thread.Sleep(500)
+                                                  If (Now - tPumped).TotalMilliseconds < 300 Then Exit For
+                                                  Xdo("key Escape")
+                                              Next
+                                          End Sub)
+        mover.Start()
+        Do While mover.IsAlive
+            tPumped = Now
+            Sandbox.Pump(50)
+        Loop
+        Sandbox.Pump(300)
+    End Sub
+
     ''' <summary>Presses and releases the mouse on a cell of a grid through its own handlers.</summary>
     Public Sub ClickCell(f As Form, gridName As String, iRow As Integer, iCol As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional upRow As Integer = -2)
         Dim grid As DataGrid = Ctl(Of DataGrid)(f, gridName)

@@ -33,27 +33,21 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S28: a drag from dgResult dropped on dgWel, a double click and the context menu each add the
-    ' row under the pointer; a question already in the tray and an unedited one are refused.
+    ' S28: a row dragged from dgResult onto dgWel with the real pointer, a double click on a row
+    ' header and the context menu each add that row; a question already in the tray and an
+    ' unedited one are refused.
     <Fact>
     Public Sub DropDoubleClickAndMenuPutRowsIntoTray()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
-            ' the drag: a press on the row, then the drop that the move starts
-            Dim iRow As Integer = RowOf(f.dgResult, "G005M11")
-            Dim r As Rectangle = f.dgResult.GetCellBounds(iRow, 2)
-            Run(f, "dgResult_MouseDown", f.dgResult, New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0))
-            SetFld(f, "pv_sWhichDragFrom", "Result")
-            Dim drop As New DragEventArgs(New DataObject(DataFormats.Text, CStr(iRow)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)
-            Run(f, "dgWel_DragDrop", f.dgWel, drop)
-            ClickRow(f, f.dgResult, RowOf(f.dgResult, "G005M13"), MouseButtons.Left)
-            Run(f, "dgResult_DoubleClick", f.dgResult, EventArgs.Empty)
+            Dim tray As New Point(f.dgWel.Width \ 2, f.dgWel.Height \ 2)
+            RealDrag(f.dgResult, CellPoint(f.dgResult, RowOf(f.dgResult, "G005M11"), 2), f.dgWel, tray)
+            Dim r As Rectangle = f.dgResult.GetCellBounds(RowOf(f.dgResult, "G005M13"), 0)
+            SendClick(f.dgResult, New Point(r.X \ 2, r.Y + r.Height \ 2), 2)
             ClickRow(f, f.dgResult, RowOf(f.dgResult, "D001M12"), MouseButtons.Right)
             f.conMenuResult_TrayIn.PerformClick()
             Assert.Equal("G005M11,G005M13,D001M12", Codes(f.dgWel))
             Assert.Empty(w.Messages)
-            ClickRow(f, f.dgResult, iRow, MouseButtons.Left)
-            SetFld(f, "pv_sWhichDragFrom", "Result")
-            Run(f, "dgWel_DragDrop", f.dgWel, drop)
+            RealDrag(f.dgResult, CellPoint(f.dgResult, RowOf(f.dgResult, "G005M11"), 2), f.dgWel, tray)
             ClickRow(f, f.dgResult, RowOf(f.dgResult, "G006M12"), MouseButtons.Right)
             f.conMenuResult_TrayIn.PerformClick()
             Assert.Equal({mdlCommon.MSG_ERREXISTWEL, mdlCommon.pb_csMsg_12}, w.Messages)
@@ -109,6 +103,42 @@ Public Class TrayHistoryTests
             Assert.Equal("有", CStr(Sandbox.GridRows(f.dgWel).Rows(2)(1)))
             Assert.Empty(w.Messages)
         End Using
+    End Sub
+
+    ' S33: a history set dragged onto the tray with the real pointer puts its questions there.
+    <Fact>
+    Public Sub HistorySetDraggedIntoTray()
+        Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+            f.tvHistory.Nodes(0).Expand()
+            Application.DoEvents()
+            Dim b As Rectangle = f.tvHistory.Nodes(0).Nodes(0).Bounds
+            RealDrag(f.tvHistory, New Point(b.X + 5, b.Y + b.Height \ 2), f.dgWel, New Point(f.dgWel.Width \ 2, f.dgWel.Height \ 2))
+            Assert.Equal("D001M11", Codes(f.dgWel))
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
+
+    ' S34: a set renamed in the tree's own label edit to a name that its date already holds is
+    ' refused with its message, and the tree keeps the old name.
+    <Fact>
+    Public Sub RefusedRenameKeepsTheOldLabel()
+        Sandbox.Ensure()
+        Sandbox.Sql("Index.mdb", "INSERT INTO TestLogIndex VALUES (4, 3, '2006/11/01 10:00:00', 'D001M10', '2003', '大学入試センター', '1/18', '本試験', '1', '', '', 'D001M12', 'センター', '全国', '図形テスト')")
+        Try
+            Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
+                f.tvHistory.ExpandAll()
+                Dim node As TreeNode = f.tvHistory.Nodes(1).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "積分テスト")
+                PressNode(f, node, MouseButtons.Left)
+                node.BeginEdit()
+                f.tvHistory.Controls.OfType(Of TextBox).First().Text = "図形テスト"
+                node.EndEdit(False)
+                Application.DoEvents()
+                Assert.Equal({"同日、同名の名前がすでに登録されています"}, w.Messages)
+                Assert.Equal("積分テスト", node.Text)
+            End Using
+        Finally
+            Sandbox.Install()
+        End Try
     End Sub
 
     ' S34, S35: a set is renamed through the label edit, then a question and a whole date are

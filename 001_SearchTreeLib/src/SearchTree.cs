@@ -71,6 +71,9 @@ public partial class SearchTree : System.Windows.Forms.DataGrid
         pv_bColumnResizable = false;
         pv_bRowResizable = false;
         InitializeComponent();
+        // A click does not focus the grid: Mono's DataGrid throws when it enters a read-only grid
+        // whose table has no rows, as the condition trail's has.
+        SetStyle(ControlStyles.Selectable, false);
     }
 }
 }

@@ -197,6 +197,8 @@ Partial Public Class frmMain
                     ' AllRowCheckControl never see them checked through a click.
                     dgResult.Item(iRow, 0) = False
                 End If
+                ' Ends the check column's edit of this cell, so the box shows the new value.
+                dgResult.EndEdit(dgResult.TableStyles(0).GridColumnStyles(0), iRow, True)
             End If
             ' Clearing here means a press and release with no movement in between starts no drag.
             pv_bAllowDragDrop = False
@@ -223,9 +225,10 @@ Partial Public Class frmMain
                 ' Must be set before DoDragDrop, because dgWel_DragDrop picks its branch from this
                 ' field, not from the payload.
                 pv_sWhichDragFrom = "Result"
-                ' DoDragDrop blocks until the drop or cancel finishes, so the flag reset below
-                ' runs only after dgWel_DragDrop has returned. The payload is the hit-test row
-                ' index as text.
+                ' The flag is reset before DoDragDrop, which blocks until the drop or cancel
+                ' finishes: a mouse move that arrives while it ends starts no second drag. The
+                ' payload is the hit-test row index as text.
+                pv_bAllowDragDrop = False
                 dgResult.DoDragDrop(pv_sDropDownRow, System.Windows.Forms.DragDropEffects.Move)
             End If
             pv_bAllowDragDrop = False
@@ -358,7 +361,7 @@ Partial Public Class frmMain
             '-------------------------------------------------------------
             '   ＳＴ：編集結果ペインから行がクリックされていないとき、
             '-------------------------------------------------------------
-            If -1 = CInt(pv_sDropDownRow) Or -1 = CInt(pv_sDropDownCol) Then
+            If -1 = CInt(pv_sDropDownRow) Or -1 < CInt(pv_sDropDownCol) Then
                 Application.DoEvents()      '   8.8.12
                 Exit Sub
             End If

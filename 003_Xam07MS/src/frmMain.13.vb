@@ -318,6 +318,7 @@ Partial Public Class frmMain
                     Me.pv_TvnSelectedNode.EndEdit(True)
                 Catch
                 End Try
+                e.CancelEdit = True
                 Me.tvHistory.LabelEdit = False
 
                 Exit Sub
@@ -335,6 +336,7 @@ Partial Public Class frmMain
                         Me.pv_TvnSelectedNode.EndEdit(True)
                     Catch
                     End Try
+                    e.CancelEdit = True
                     Me.tvHistory.LabelEdit = False
 
                     Exit Sub
@@ -521,7 +523,7 @@ Partial Public Class frmMain
                 pv_sWhichDragFrom = "History"
                 pv_sDropDownRow = "0"
                 '名前表示のTextBoxがComboBoxにドロップされた時の効果を指定
-                Me.dgResult.DoDragDrop(Me.pv_sDropDownRow, DragDropEffects.Copy)
+                Me.dgResult.DoDragDrop(Me.pv_sDropDownRow, DragDropEffects.Move)
 
             End If
         Catch ex As Exception

@@ -13,6 +13,7 @@ Partial Public Class frmMain
         pv_frmStartUp = New frmStartUp
         pv_frmStartUp.Show()
         pv_frmStartUp.Refresh()
+        Application.DoEvents()
 
         ' デザイナの Checked 設定が SetKeyWord と SetDaibunruiWord を呼び、DB を検索するため、
         ' 設定と DB ファイル名を先に読む。旧バージョンのデータフォルダを引き継いだ後は読み直す
@@ -31,8 +32,8 @@ Partial Public Class frmMain
         Try
             '選択年度のデータフォルダが見つからない場合は参照先を尋ねる
             If Not CheckDataDir() Then
-                Me.Close()
-                Exit Sub
+                ' The program ends here; a form closed inside its own Load fails under Mono.
+                End
             End If
 
             '「編集・解答」あり を表す名称

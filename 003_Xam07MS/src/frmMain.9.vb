@@ -838,6 +838,9 @@ Partial Public Class frmMain
 
             'プロパティ設定
             With Me.dgWel
+                ' A click does not focus the tray (SetStyle is protected): Mono's DataGrid throws
+                ' when it enters or leaves the tray while the tray is empty.
+                GetType(Control).GetMethod("SetStyle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Me.dgWel, New Object() {ControlStyles.Selectable, False})
                 .CaptionVisible = False
                 .RowHeadersVisible = False
                 .RowHeaderWidth = 20

@@ -62,7 +62,12 @@ Public Module Sandbox
 
     ''' <summary>Runs a query on a database file of the sample install with sqlite3 and returns its output.</summary>
     Public Function Sql(ByVal sDbFile As String, ByVal sQuery As String) As String
-        Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(InstallDir, "Mathematics", sDbFile) & """ """ & sQuery & """")
+        Return Output("sqlite3", """" & Path.Combine(InstallDir, "Mathematics", sDbFile) & """ """ & sQuery & """")
+    End Function
+
+    ''' <summary>Runs a command, waits for it and returns its output (UTF-8), trimmed.</summary>
+    Public Function Output(ByVal sFile As String, ByVal sArgs As String) As String
+        Dim psi As New ProcessStartInfo(sFile, sArgs)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.StandardOutputEncoding = Text.Encoding.UTF8
@@ -246,15 +251,7 @@ Friend Module FormMembers
 
     ''' <summary>Runs xdotool (real X input) and returns its output.</summary>
     Public Function Xdo(ByVal sArgs As String) As String
-        Dim psi As New ProcessStartInfo("xdotool", sArgs)
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        psi.StandardOutputEncoding = Text.Encoding.UTF8
-        Using p As Process = Process.Start(psi)
-            Dim sOut As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return sOut.Trim()
-        End Using
+        Return Sandbox.Output("xdotool", sArgs)
     End Function
 
     ''' <summary>The X window named sName, or "" (xdotool's own search matches no Japanese name).</summary>

@@ -33,6 +33,10 @@ Public Class clsBoot
             argExcep = ex
             MsgBox("Xam2007起動メニューは２つ同時には起動できません。", MsgBoxStyle.Critical, "エラー")
             Exit Sub
+        Catch ex As UnauthorizedAccessException
+            ' A copy in another user's session holds the machine-wide mutex.
+            MsgBox("Xam2007起動メニューは２つ同時には起動できません。", MsgBoxStyle.Critical, "エラー")
+            Exit Sub
         End Try
 
         ' A zero timeout returns at once; False means another copy holds the mutex.

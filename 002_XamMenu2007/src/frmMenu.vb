@@ -131,6 +131,7 @@ Public Class frmMenu
                         Me.Visible = True
                         Me.Activate()
                     End If
+                    grfxThis.Dispose()
 
                 End If
             End If

@@ -77,6 +77,11 @@ Public Class MainViewTests
             Assert.True(CBool(rows.Rows(3)(0)))
             f.conMenuResult_CheckOff.PerformClick()
             Assert.False(CBool(rows.Rows(3)(0)))
+            ' A row without a year stops 全選択 with a message, and the window is usable again.
+            rows.Rows(0)(3) = DBNull.Value
+            f.btnAllChecked.PerformClick()
+            Assert.Single(w.Messages)
+            Assert.True(f.dgResult.Enabled And f.btnGo.Enabled)
         End Using
     End Sub
 
@@ -99,11 +104,19 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S19: an unlocked memo is saved on LostFocus into the index, the master database and the grid.
+    ' S19: an unlocked memo is saved on LostFocus into the index, the master database and the grid
+    ' row, here after the grid was sorted by a click on a column header.
     <Fact>
     Public Sub MemoIsSavedInBothDatabases()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
-            f.dgResult.CurrentRowIndex = 1
+            Dim r As Rectangle = f.dgResult.GetCellBounds(0, 5)
+            SendClick(f.dgResult, New Point(r.X + r.Width \ 2, r.Y - 5))
+            Dim iRow As Integer = 0
+            Do Until CStr(f.dgResult.Item(iRow, 21)) = "D001M12"
+                iRow += 1
+            Loop
+            Assert.NotEqual(RowOf(f.dgResult, "D001M12"), iRow)
+            f.dgResult.CurrentRowIndex = iRow
             f.btnSizeKaniHyouji.PerformClick()
             f.TabCtrPreview.SelectedTab = f.TabPage10
             Sandbox.Pump(200)
@@ -112,7 +125,7 @@ Public Class MainViewTests
             Run(f, "txtMemo_LostFocus", f.txtMemo, EventArgs.Empty)
             Assert.Equal("確率の基本", Sandbox.Sql("Index.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
             Assert.Equal("確率の基本", Sandbox.Sql("Index_Master.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
-            Assert.Equal("確率の基本", Sandbox.GridRows(f.dgResult).Rows(1)(20))
+            Assert.Equal("確率の基本", f.dgResult.Item(iRow, 20))
             Assert.Empty(w.Messages)
         End Using
         Sandbox.Install()

@@ -52,6 +52,15 @@ Public Class TrayHistoryTests
             f.conMenuResult_TrayIn.PerformClick()
             Assert.Equal({mdlCommon.MSG_ERREXISTWEL, mdlCommon.pb_csMsg_12}, w.Messages)
             Assert.Equal(3, Sandbox.GridRows(f.dgWel).Rows.Count)
+            ' A double click on a row of a year whose data is not set up is refused as a drop is.
+            Dim dirs() As String = mdlCommon.strctMySubject.sDataDir
+            Dim sDir As String = dirs(3)
+            dirs(3) = ""
+            r = f.dgResult.GetCellBounds(RowOf(f.dgResult, "D001M11"), 0)
+            SendClick(f.dgResult, New Point(r.X \ 2, r.Y + r.Height \ 2), 2)
+            dirs(3) = sDir
+            Assert.Equal("セットアップされていない年度のデータはトレイに入れることはできません", w.Messages.Last())
+            Assert.Equal(3, Sandbox.GridRows(f.dgWel).Rows.Count)
         End Using
     End Sub
 

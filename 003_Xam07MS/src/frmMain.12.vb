@@ -373,6 +373,10 @@ Partial Public Class frmMain
             '   ＳＴ：ワープロファイルが参照先にない場合の処理
             '-------------------------------------------------------------
             oMyCell = dgResult.CurrentCell                 '10.02ADD
+            If IsDataSetup(CInt(dgResult.Item(oMyCell.RowNumber, 3))) = False Then
+                MsgBox("セットアップされていない年度のデータはトレイに入れることはできません", MsgBoxStyle.Exclamation, "エラー")
+                Exit Sub
+            End If
             If GetStringFromDataGrid(dgResult, oMyCell.RowNumber, 1) <> pv_sHensyu_Exist Then
                 MessageBox.Show("編集なしの問題はテストトレイに入れられません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
@@ -684,7 +688,7 @@ Partial Public Class frmMain
                 ''-------------------------------------------------------------
                 ''   ＳＴ：ドロップダウン対応
                 ''-------------------------------------------------------------
-                iJKNo = CInt(dgResult.Item(iRow, 3))            '校種(1～6 = 小１～中３、1001～ = 高１～)確定
+                iJKNo = CInt(oDataTable.Rows(iRow).Item(3))     '校種(1～6 = 小１～中３、1001～ = 高１～)確定
                 ''-------------------------------------------------------------
                 ''   ＥＮＤ
                 ''-------------------------------------------------------------
@@ -704,6 +708,8 @@ Partial Public Class frmMain
             Call EnabledFormControl(True)
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            dgResult.Enabled = True
+            Call EnabledFormControl(True)
             MessageBox.Show("(btnAllChecked_Click)エラー番号：" & CStr(Err.Number) _
                         & ControlChars.CrLf & Err.Description, "エラー")
         End Try

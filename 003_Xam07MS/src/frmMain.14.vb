@@ -234,9 +234,10 @@ Partial Public Class frmMain
         Dim sec As TreeNode
         Dim thi As TreeNode
         Try
-            For Each fir In tvHistory.Nodes
+            ' The loops walk copies, so a removal does not make them skip the next node.
+            For Each fir In New ArrayList(tvHistory.Nodes)
                 iCount2 = 0
-                For Each sec In fir.Nodes
+                For Each sec In New ArrayList(fir.Nodes)
                     iCount3 = 0
                     For Each thi In sec.Nodes
                         ' A second-level node is kept only if it has children, and a top-level

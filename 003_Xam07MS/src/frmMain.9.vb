@@ -300,6 +300,8 @@ Partial Public Class frmMain
             
             Select Case pv_iActiveGrid
                 Case 0
+                    ' The grid may be sorted, so its current row is looked up in the table.
+                    iRow = oTable1.Rows.IndexOf(CType(Me.BindingContext(dgResult.DataSource, dgResult.DataMember).Current, DataRowView).Row)
                     'ワークデータへの設定
                     oTable1.Rows(iRow).Item(20) = Replace(strtmp1, "''", "'", 1, -1, CompareMethod.Text)
                     'お気に入りワークへの設定

@@ -285,6 +285,7 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show("(DispFile)エラー番号：" & Err.Number & vbCrLf & Err.Description, "エラー")
         End Try
 
@@ -634,8 +635,14 @@ Partial Public Class frmMain
             If strctMySubject.sInitWpApp.ToLower = "word" Then
                 wkApp = VB.CreateObject("Word.Application")
                 ' The third argument of Documents.Open is ReadOnly, so the data file is opened
-                ' read-only.
-                wkApp.Documents.Open(sFileName, , True)
+                ' read-only. If it cannot be opened, the hidden Word is closed before the error
+                ' goes on to the caller.
+                Try
+                    wkApp.Documents.Open(sFileName, , True)
+                Catch ex As Exception
+                    wkApp.Quit()
+                    Throw
+                End Try
                 If bJumpAns Then
                     If iYear >= 2004 Then
                         ' In Word's GoTo, -1 is the bookmark target, and the fourth argument is

@@ -247,6 +247,7 @@ Partial Public Class frmMain
 
                         Catch ex As Exception
                             .TaroLibrary.Quit()
+                            .Quit()
                             objWord = Nothing
                             MessageBox.Show("ブックマークが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Exit Function
@@ -372,6 +373,7 @@ Partial Public Class frmMain
             ' False.
             MessageBox.Show("(DispWpFile_B)エラー番号：" & Err.Number & vbCr & vbLf & Err.Description, "エラー")
             If strctMySubject.sInitWpApp.ToLower() = "word" Then
+                If Not objWord Is Nothing Then objWord.Quit()
                 objWord = Nothing
             End If
             Exit Function

@@ -198,8 +198,8 @@ Partial Public Class frmMain
             ' GetAllHistory returns a non-empty string on failure. The tree stays cleared in that
             ' case.
             If sbAllHistoryString <> "" Then 'エラー
-                MessageBox.Show("(SetHistoryTree)エラー番号：" & CStr(Err.Number) _
-                    & vbCrLf & Err.Description, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("(SetHistoryTree)エラー番号：" & sbAllHistoryString _
+                    & vbCrLf & sHistoryMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
 

@@ -130,6 +130,7 @@ Partial Public Class frmMain
 
         Catch oExcept As Exception
 
+            GsConnection.Close()
             GsStr = CStr(Err.Number)
             sErrMsg = Err.Description
             Return GsStr
@@ -170,6 +171,7 @@ Partial Public Class frmMain
 
         Catch oExcept As Exception
 
+            GsConnection.Close()
             GsStr = CStr(Err.Number)
             sErrMsg = Err.Description
             Return GsStr
@@ -287,6 +289,7 @@ Partial Public Class frmMain
 
         Catch oExcept As Exception
 
+            GsConnection.Close()
             GsStr = CStr(Err.Number)
             sErrMsg = Err.Description
             Return GsStr

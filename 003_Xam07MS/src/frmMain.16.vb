@@ -236,8 +236,9 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
-            ' Exit Function returns the default 0, so any failure reaches the caller the same as
-            ' an empty result. No message is shown and SetColorSearchTree is skipped.
+            ' Exit Function returns the default 0, so after the message the caller treats any
+            ' failure as an empty result. SetColorSearchTree is skipped.
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -319,6 +320,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -421,6 +423,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -516,6 +519,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -594,6 +598,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -690,6 +695,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -786,6 +792,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function
@@ -864,6 +871,7 @@ Partial Public Class frmMain
         Catch exp As Exception
             ' カーソルを元に戻す(2012/03/11)
             Me.Cursor = Cursors.Default
+            MessageBox.Show("エラー番号：" & CStr(Err.Number) & Chr(13) & Chr(10) & Err.Description, "エラー")
             Exit Function
         End Try
     End Function

@@ -536,6 +536,7 @@ Partial Public Class frmMain
             .ReadOnly = True
         End With
         gs.GridColumnStyles.Add(TS)
+        g.Dispose()
         With grdSearchTree
             .TableStyles.Clear()
             .TableStyles.Add(gs)
@@ -658,6 +659,7 @@ Partial Public Class frmMain
                         .TableStyles(0).GridColumnStyles("" & iCol).Width = g.MeasureString(pv_sSTColumn(iCol), .HeaderFont).Width + 5
                     End If
                 Next
+                g.Dispose()
             End With
         Catch ex As Exception
             MessageBox.Show("frmMain:SetColorSearchTree：" & Err.Number & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -720,6 +722,7 @@ Partial Public Class frmMain
                 End With
                 gs.GridColumnStyles.Add(ts)
             Next
+            g.Dispose()
             With grdSearchTree
                 .TableStyles.Clear()
                 .TableStyles.Add(gs)

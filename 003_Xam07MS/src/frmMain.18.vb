@@ -140,6 +140,7 @@ Partial Public Class frmMain
                         .TableStyles(0).GridColumnStyles(CStr(i)).Width = 0
                     End If
                 Next i
+                objPicBox.Dispose()
 
             End With
         Catch oExcept As Exception

@@ -347,7 +347,7 @@ Partial Public Class frmMain
         Me.grdSearchTree.ParentRowsVisible = False
         Me.grdSearchTree.ReadOnly = True
         Me.grdSearchTree.RowHeadersVisible = False
-        Me.grdSearchTree.Size = New System.Drawing.Size(407, pv_ciColumnFileID)
+        Me.grdSearchTree.Size = New System.Drawing.Size(407, 23)
         Me.grdSearchTree.TabIndex = 0
         Me.grdSearchTree.TabStop = False
         '

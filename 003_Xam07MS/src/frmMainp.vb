@@ -37,6 +37,7 @@ Partial Public Class frmMain
         End If
         If Dir(sTemplate) = "" And bExistCheck = False Then
             MessageBox.Show("指定されたファイルが存在しません。" & vbNewLine & "File Name :" & sTemplate, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Function
         End If
         If bExistCheck Then
             sFileName = mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & sDaimonNo & strTemp
@@ -163,6 +164,8 @@ Partial Public Class frmMain
 				Try
 					Diagnostics.Process.Start(sFileName)
 				Catch excpt As Exception
+					MessageBox.Show("(DispTxtFile)エラー番号：" & CStr(Err.Number) & vbNewLine & Err.Description, "エラー")
+					DispTxtFile = False
 				End Try
 			End If
 			

@@ -603,9 +603,10 @@ Partial Module mdlCommon
 
             OLDBConn.Close()
 
-            Return sErrMsg
+            Return ""
 
         Catch ex As Exception
+            OLDBConn.Close()
             sErrString = CStr(Err.Number)
             sErrMsg = Err.Description
             Return sErrString
@@ -640,9 +641,10 @@ Partial Module mdlCommon
 
             OLDBConn.Close()
 
-            Return sErrMsg
+            Return ""
 
         Catch ex As Exception
+            OLDBConn.Close()
             sError = CStr(Err.Number)
             sErrMsg = Err.Description
             Return sError

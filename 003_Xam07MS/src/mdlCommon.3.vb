@@ -92,6 +92,7 @@ Partial Module mdlCommon
 
         Catch TestLogIndexExportException As Exception
 
+            If Not SW Is Nothing Then SW.Close()
             WorkString3 = Err.Number & ":" & Err.Description
             Export_His_CSV = WorkString3
         End Try
@@ -157,6 +158,7 @@ Partial Module mdlCommon
                     'sRetが空文字でない場合、
                     If sRet <> "" Then
 
+                        oStrm.close()
                         '処理結果の履歴を代入
                         Inport_His_CSV = sRet
 
@@ -178,6 +180,7 @@ Partial Module mdlCommon
                         'sRetが空文字でない場合、
                         If sRet <> "" Then
 
+                            oStrm.close()
                             '処理結果の履歴を代入
                             Inport_His_CSV = sRet
 
@@ -233,6 +236,7 @@ Partial Module mdlCommon
             Inport_His_CSV = sErrMsg
 
         Catch TestLogIndexExportException As Exception
+            oStrm.close()
             sErrMsg = Err.Number & ":" & Err.Description
 
             Inport_His_CSV = sErrMsg
@@ -599,6 +603,7 @@ Partial Module mdlCommon
             Exit Function
         Catch ex As Exception
 
+            myConn.Close()
             sErrMsg = Err.Description
 
             '処理結果の履歴を代入

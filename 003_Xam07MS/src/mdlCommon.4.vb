@@ -22,8 +22,8 @@ Partial Module mdlCommon
 
 
         Try
-            ' Reset on every call, so the flag describes only this save. In this method only a
-            ' refused year data folder sets it to False.
+            ' Reset on every call, so the flag describes only this save. A refused year data
+            ' folder or an error in this method sets it to False.
             pb_bConfigWriteSuccess = True
 
             'Phase.Ⅰ  共通項目
@@ -1085,6 +1085,7 @@ Partial Module mdlCommon
 
             ' Any exception stops the remaining writes. Values written before it stay in the
             ' registry, so a failed save can leave some options new and others old.
+            pb_bConfigWriteSuccess = False
             MsgBox("(WriteRegistry)エラー：" & Err.Number & vbCrLf & Err.Description)
 
         End Try

@@ -125,7 +125,7 @@ Public Class MainViewTests
             Run(f, "txtMemo_LostFocus", f.txtMemo, EventArgs.Empty)
             Assert.Equal("確率の基本", Sandbox.Sql("Index.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
             Assert.Equal("確率の基本", Sandbox.Sql("Index_Master.mdb", "SELECT MainMemo FROM MainIndex WHERE DaimonNo='D001M12'"))
-            Assert.Equal("確率の基本", f.dgResult.Item(iRow, 20))
+            Assert.Equal("確率の基本", Sandbox.GridRows(f.dgResult).Rows(1)(20))
             Assert.Empty(w.Messages)
         End Using
         Sandbox.Install()

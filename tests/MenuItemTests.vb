@@ -44,6 +44,9 @@ Public Class MenuItemTests
         Dim f As frmMain = Sandbox.OpenMain()
         Dim sCsv As String = Path.Combine(Sandbox.Root, "history.csv")
         File.Delete(sCsv)
+        ' A quote inside a text field comes back as it was.
+        Const sQuoted As String = "'>' || char(34) || '2006年' || char(34)"
+        Sandbox.Sql("Index.mdb", "UPDATE TestLogIndex SET FindItems = " & sQuoted & " WHERE TestKey = 2")
         Try
             Using w As New DialogWatcher
                 AcceptFile(w, Ctl(Of FileDialog)(f, "SaveFileDialog1"), sCsv)
@@ -54,6 +57,14 @@ Public Class MenuItemTests
                 Ctl(Of MenuItem)(f, "MenuTHistoryInp").PerformClick()
                 Assert.Empty(w.Messages)
                 Assert.Equal(2 * iRows, Leaves(Ctl(Of TreeView)(f, "tvHistory").Nodes))
+                Assert.Equal("2", Sandbox.Sql("Index.mdb", "SELECT COUNT(*) FROM TestLogIndex WHERE FindItems = " & sQuoted))
+                ' A row whose question number is not a number ends the import with an error and is not stored.
+                Dim sLines() As String = File.ReadAllLines(sCsv, Text.Encoding.Default)
+                File.WriteAllLines(sCsv, {sLines(0), sLines(1).Replace(""",1,""", """,x,""")}, Text.Encoding.Default)
+                AcceptFile(w, Ctl(Of FileDialog)(f, "OpenFileDialog1"), sCsv)
+                Ctl(Of MenuItem)(f, "MenuTHistoryInp").PerformClick()
+                Assert.Equal(2, w.Messages.Count)
+                Assert.Equal(CStr(2 * iRows), Sandbox.Sql("Index.mdb", "SELECT COUNT(*) FROM TestLogIndex"))
             End Using
         Finally
             f.Close()

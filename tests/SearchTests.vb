@@ -38,6 +38,11 @@ Public Class SearchTests
                 Assert.Equal("G007M11,G008M12", Codes(f.dgResult))
                 Assert.Equal("20|0|1", Sandbox.Sql("Index.mdb", "SELECT COUNT(*), SUM(KeyWord='接線'), SUM(KeyWord='頻出') FROM KeyIndex"))
                 Assert.Equal(20, f.cboFreeWord.Items.Count)
+                ' A keyword that cannot be stored is reported.
+                Sandbox.Sql("Index.mdb", "CREATE TRIGGER NoKey BEFORE INSERT ON KeyIndex BEGIN SELECT RAISE(ABORT, 'KeyIndex locked'); END")
+                f.cboFreeWord.Text = "微分"
+                PressEnter(f.cboFreeWord)
+                Assert.Contains("KeyIndex locked", w.Messages(17))
             End Using
         Finally
             Sandbox.Install()

@@ -62,6 +62,7 @@ Partial Public Class frmMain
         Dim GsAdapter As OleDbDataAdapter
         Dim GsDataTable As DataTable
         Dim GsErrMsg As String
+        Dim GsRet As String
 
         Try
             GsConnection.ConnectionString = CreateDBConnStr()
@@ -86,9 +87,12 @@ Partial Public Class frmMain
             If GsDataTable.Rows.Count = 0 Then
                 ' The keyword is new, so it is added with a fresh id. An existing keyword only
                 ' gets its timestamp refreshed, so this path never stores the same keyword twice.
-                Call Set_KeyIndex(GsErrMsg)
+                GsRet = Set_KeyIndex(GsErrMsg)
             Else
-                Call Set_KeyDate(GsErrMsg)
+                GsRet = Set_KeyDate(GsErrMsg)
+            End If
+            If GsRet <> "" Then
+                MessageBox.Show("(InsertKeyWord)エラー番号：" & GsRet & Chr(13) & Chr(10) & GsErrMsg, "エラー")
             End If
         Catch oExcept As Exception
             MessageBox.Show("(GetDataTable)エラー番号：" & CStr(Err.Number) _

@@ -126,7 +126,7 @@ Partial Public Class frmMain
             SW.WriteLine(String.Join(",", sItems))
             For Each oRow In oDataTable.Rows
                 For i = 1 To oDataTable.Columns.Count - 1
-                    sItems(i - 1) = """" & oRow(i).ToString() & """"
+                    sItems(i - 1) = """" & Replace(oRow(i).ToString(), """", """""") & """"
                 Next
                 SW.WriteLine(String.Join(",", sItems))
             Next

@@ -329,6 +329,7 @@ Partial Public Class frmMain
             Me.ResumeLayout()
             Exit Sub
         Catch ex As Exception
+            mConn.Close()
             MessageBox.Show("frmMain:txtMemo_LostFocus：" & CStr(Err.Number) & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Exit Sub
         End Try
@@ -406,6 +407,7 @@ Partial Public Class frmMain
             
             Exit Sub
         Catch ex As Exception
+            mConn.Close()
             MessageBox.Show("frmMain:txtKaniHyouji_LostFocus：" & CStr(Err.Number) & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Exit Sub
         End Try
@@ -481,6 +483,7 @@ Partial Public Class frmMain
             
             Exit Sub
         Catch ex As Exception
+            mConn.Close()
             MessageBox.Show("frmMain:txtBikou_LostFocus：" & CStr(Err.Number) & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Exit Sub
         End Try

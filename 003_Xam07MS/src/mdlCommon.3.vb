@@ -61,25 +61,26 @@ Partial Module mdlCommon
                 WorkString1 = WorkString1 & arrSearchHistoryData(iData).iTestID.ToString & ","
                 WorkString1 = WorkString1 & arrSearchHistoryData(iData).dateDate.ToString(FORMAT_DATETIME) & ","
 
-                ' Text fields are quoted with no escaping. divideHistoryData ends each field at
-                ' the next quote, so the column order and quoting here must match it.
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sFileNo & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sNendoCode & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sDaigakumei & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sNitteiHoushiki & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sGakubuGakka & """" & ","
+                ' Text fields are quoted, with each quote inside them doubled. divideHistoryData
+                ' ends each field at the next single quote, so the column order and quoting here
+                ' must match it.
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sFileNo, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sNendoCode, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sDaigakumei, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sNitteiHoushiki, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sGakubuGakka, """", """""") & """" & ","
 
                 WorkString1 = WorkString1 & arrSearchHistoryData(iData).iMondaiNo & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sFindItems & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sFindItems, """", """""") & """" & ","
 
                 ' The memo column is always written as a quoted single space, and sMemo is not
                 ' exported, so an import reads the memo back as " ".
                 WorkString1 = WorkString1 & """ "","
 
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sDaimonNo & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sKousyuName & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sPrefName & """" & ","
-                WorkString1 = WorkString1 & """" & arrSearchHistoryData(iData).sSetName & """"
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sDaimonNo, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sKousyuName, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sPrefName, """", """""") & """" & ","
+                WorkString1 = WorkString1 & """" & Replace(arrSearchHistoryData(iData).sSetName, """", """""") & """"
                 SW.WriteLine(WorkString1)
 
             Next
@@ -278,33 +279,33 @@ Partial Module mdlCommon
 
             '***ファイルNo***
             'ダブルクォーテーションの位置
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
             'ダブルクォーテーションを取り除く
-            strHistory.sFileNo = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            strHistory.sFileNo = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             '***年度・年度コード***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sNendoCode = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sNendoCode = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             '***大学***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sDaigakumei = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sDaigakumei = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             '***日程方式***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sNitteiHoushiki = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sNitteiHoushiki = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             '***学部・学科***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sGakubuGakka = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sGakubuGakka = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
@@ -315,40 +316,40 @@ Partial Module mdlCommon
             iCopy = iString + 1
 
             '***検索条件***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sFindItems = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sFindItems = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             '***メモ***
-            iString = sBuffer.IndexOf(""""c, iCopy + 1)
-            strHistory.sMemo = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+            iString = QuoteEnd(sBuffer, iCopy + 1)
+            strHistory.sMemo = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
             iString = iString + 1
             iCopy = iString + 1
 
             If iYear >= 2004 Then
 
                 '***問題作成時、DaimonNo***
-                iString = sBuffer.IndexOf(""""c, iCopy + 1)
-                strHistory.sDaimonNo = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+                iString = QuoteEnd(sBuffer, iCopy + 1)
+                strHistory.sDaimonNo = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
                 iString = iString + 1
                 iCopy = iString + 1
 
                 '***問題作成時、校種***
-                iString = sBuffer.IndexOf(""""c, iCopy + 1)
-                strHistory.sKousyuName = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+                iString = QuoteEnd(sBuffer, iCopy + 1)
+                strHistory.sKousyuName = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
                 iString = iString + 1
                 iCopy = iString + 1
 
                 '***問題作成時、県***
-                iString = sBuffer.IndexOf(""""c, iCopy + 1)
-                strHistory.sPrefName = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+                iString = QuoteEnd(sBuffer, iCopy + 1)
+                strHistory.sPrefName = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
                 iString = iString + 1
                 iCopy = iString + 1
 
                 '***問題作成時、問題フォルダ名称***
-                iString = sBuffer.IndexOf(""""c, iCopy + 1)
-                strHistory.sSetName = sBuffer.Substring(iCopy + 1, iString - iCopy - 1)
+                iString = QuoteEnd(sBuffer, iCopy + 1)
+                strHistory.sSetName = Replace(sBuffer.Substring(iCopy + 1, iString - iCopy - 1), """""", """")
                 iString = iString + 1
                 iCopy = iString + 1
 
@@ -368,14 +369,24 @@ Partial Module mdlCommon
             Return strHistory
 
         Catch esyosa As Exception
-            ' Fields not reached keep their defaults (Nothing or 0), and the caller still uses
-            ' this partial result.
+            ' A row that cannot be read is shown and thrown on, so the caller stores no partial
+            ' record and ends the import with the error.
             Call MsgBox("エラー：" & Err.Number & vbCrLf & Err.Description)
 
             '処理結果の履歴を代入
             divideHistoryData = strHistory
+            Throw
         End Try
 
+    End Function
+
+    ' 引用符で囲まれた項目の閉じ引用符の位置（項目内の引用符は "" と二重になっている）
+    Private Function QuoteEnd(ByVal sBuffer As String, ByVal iStart As Integer) As Integer
+        Dim iEnd As Integer = sBuffer.IndexOf(""""c, iStart)
+        Do While iEnd >= 0 AndAlso iEnd + 1 < sBuffer.Length AndAlso sBuffer.Chars(iEnd + 1) = """"c
+            iEnd = sBuffer.IndexOf(""""c, iEnd + 2)
+        Loop
+        Return iEnd
     End Function
 
     ''' <summary>
@@ -578,7 +589,7 @@ Partial Module mdlCommon
             sinstOK.Parameters.AddWithValue("@TestID", strctHistory.iTestID)
             ' The date is passed as text in FORMAT_DATETIME, not as a Date value.
             sinstOK.Parameters.AddWithValue("@Date", strctHistory.dateDate.ToString(FORMAT_DATETIME))
-            ' Fields left Nothing by a failed parse are stored as empty strings.
+            ' Fields left Nothing are stored as empty strings.
             sinstOK.Parameters.AddWithValue("@FileNo", If(strctHistory.sFileNo, ""))
             sinstOK.Parameters.AddWithValue("@NendoCode", If(strctHistory.sNendoCode, ""))
             sinstOK.Parameters.AddWithValue("@Daigakumei", If(strctHistory.sDaigakumei, ""))

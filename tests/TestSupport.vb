@@ -268,6 +268,9 @@ Friend Module FormMembers
     ''' after the release (one that was started again) is cancelled with Escape.
     ''' </summary>
     Public Sub RealDrag(src As Control, pFrom As Point, dst As Control, pTo As Point)
+        ' Each new form opens lower on the screen than the last; back to the corner, so both points are on it.
+        src.FindForm().Location = Point.Empty
+        Sandbox.Pump(300)
         Dim a As Point = src.PointToScreen(pFrom), b As Point = dst.PointToScreen(pTo)
         Dim tPumped As Date = Now
         Dim mover As New Threading.Thread(Sub()

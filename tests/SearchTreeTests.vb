@@ -3,7 +3,7 @@ Imports SearchTreeLib
 
 Public Class SearchTreeTests
 
-    ' L1: a mouse down on a column border is shifted off it, so no column drag starts.
+    ' A mouse down on a column border is shifted off it, so no column drag starts.
     <Fact>
     Public Sub MouseDownOnColumnBorderIsShiftedOffIt()
         Using f As New Form, grid As New SearchTree

@@ -1,9 +1,8 @@
-using System;
 using System.Windows.Forms;
 
 namespace SearchTreeLib
 {
-public partial class SearchTree : System.Windows.Forms.DataGrid
+public partial class SearchTree : DataGrid
 {
 
     // SearchTree overrides dispose to clean up the component list.
@@ -11,7 +10,7 @@ public partial class SearchTree : System.Windows.Forms.DataGrid
     {
         if (disposing)
         {
-            if ((components != null))
+            if (components != null)
             {
                 components.Dispose();
             }
@@ -23,15 +22,15 @@ public partial class SearchTree : System.Windows.Forms.DataGrid
     /// Every mouse handler forwards adjusted coordinates, so down, move and up events agree on the
     /// position.
     /// </summary>
-    protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
+    protected override void OnMouseDown(MouseEventArgs e)
     {
         base.OnMouseDown(ReplaceMouseEventArgs(e));
     }
-    protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
+    protected override void OnMouseMove(MouseEventArgs e)
     {
         base.OnMouseMove(ReplaceMouseEventArgs(e));
     }
-    protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
+    protected override void OnMouseUp(MouseEventArgs e)
     {
         base.OnMouseUp(ReplaceMouseEventArgs(e));
     }
@@ -39,7 +38,7 @@ public partial class SearchTree : System.Windows.Forms.DataGrid
     /// Returns a copy of e with X/Y moved left/up off any resize border that is disabled. Button,
     /// Clicks and Delta are kept unchanged.
     /// </summary>
-    protected MouseEventArgs ReplaceMouseEventArgs(System.Windows.Forms.MouseEventArgs e)
+    protected MouseEventArgs ReplaceMouseEventArgs(MouseEventArgs e)
     {
         int PosX = e.X;
         int PosY = e.Y;
@@ -61,8 +60,7 @@ public partial class SearchTree : System.Windows.Forms.DataGrid
                 PosY -= 1;
             }
         }
-        System.Windows.Forms.MouseEventArgs ret = new System.Windows.Forms.MouseEventArgs(e.Button, e.Clicks, PosX, PosY, e.Delta);
-        return ret;
+        return new MouseEventArgs(e.Button, e.Clicks, PosX, PosY, e.Delta);
     }
 
     public SearchTree()

@@ -8,7 +8,7 @@ Imports XamMenu2007
 ''' </summary>
 Public Class MenuTests
 
-    ' M1: while another copy holds the mutex "Xam2007Menu", the menu says so and does not start.
+    ' While another copy holds the mutex "Xam2007Menu", the menu says so and does not start.
     <Fact>
     Public Sub SecondCopyIsRefused()
         Dim held As New ManualResetEvent(False), done As New ManualResetEvent(False)
@@ -29,7 +29,7 @@ Public Class MenuTests
         End Try
     End Sub
 
-    ' M2: Mathematics is installed, so its "on" button shows; every other subject shows "off".
+    ' Mathematics is installed, so its "on" button shows; every other subject shows "off".
     <Fact>
     Public Sub OnlyInstalledSubjectIsOn()
         Sandbox.Ensure()
@@ -43,7 +43,7 @@ Public Class MenuTests
         End Using
     End Sub
 
-    ' M3: a subject program that cannot be started: message, InstallDir deleted, button off.
+    ' A subject program that cannot be started: message, InstallDir deleted, button off.
     <Fact>
     Public Sub FailedLaunchTurnsSubjectOff()
         Sandbox.Ensure()
@@ -65,13 +65,13 @@ Public Class MenuTests
         End Try
     End Sub
 
-    ' M4: btnAtFirst opens the tutorial page of the install.
+    ' btnAtFirst opens the tutorial page of the install.
     <Fact>
     Public Sub AtFirstOpensTutorial()
         Assert.True(ClickStarts("btnAtFirst", Path.Combine("HtmlFiles", "tutorial", "index.htm")))
     End Sub
 
-    ' M5: btnPDFManual opens the PDF manual of the install.
+    ' btnPDFManual opens the PDF manual of the install.
     <Fact>
     Public Sub PDFManualOpensManual()
         Assert.True(ClickStarts("btnPDFManual", "ManualXam07.pdf"))
@@ -104,14 +104,14 @@ Public Class MenuTests
         End Try
     End Function
 
-    ' M6: btnExit closes the menu and ends its process (run in a process of its own, since End
+    ' btnExit closes the menu and ends its process (run in a process of its own, since End
     ' ends the process that runs it).
     <Fact>
     Public Sub ExitEndsTheMenu()
         Assert.Equal("", ClickInOwnProcess("btnExit"))
     End Sub
 
-    ' M3: btn_M_on starts the installed DIR/Mathematics/Xam07M_S.exe and the menu ends; the
+    ' btn_M_on starts the installed DIR/Mathematics/Xam07M_S.exe and the menu ends; the
     ' started program is still running its main window some seconds later.
     <Fact>
     Public Sub LaunchStartsSubjectAndEnds()

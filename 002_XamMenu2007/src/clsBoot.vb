@@ -29,8 +29,6 @@ Public Class clsBoot
             End If
             mutexObject = New Mutex(False, MutexName)
         Catch ex As ApplicationException
-            Dim argExcep As ApplicationException
-            argExcep = ex
             MsgBox("Xam2007起動メニューは２つ同時には起動できません。", MsgBoxStyle.Critical, "エラー")
             Exit Sub
         Catch ex As UnauthorizedAccessException

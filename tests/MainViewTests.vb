@@ -1,9 +1,9 @@
 Imports Xam07M_S
 
-' S14-S20: the condition trail, browsing, checking, preview, memo and panes of the main window.
+' The condition trail, browsing, checking, preview, memo and panes of the main window.
 Public Class MainViewTests
 
-    ' S14: a click on a trail column jumps to that step (after a click on the empty tray; the clicks
+    ' A click on a trail column jumps to that step (after a click on the empty tray; the clicks
     ' reach the grids as real clicks do); back, forward, and back from the second page.
     <Fact>
     Public Sub BackForwardAndJumpInTheTrail()
@@ -29,7 +29,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S15: both clear buttons return to all records with the trail at its root.
+    ' Both clear buttons return to all records with the trail at its root.
     <Fact>
     Public Sub ClearConditions()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -44,7 +44,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S16: the browse buttons move the current row and show its number.
+    ' The browse buttons move the current row and show its number.
     <Fact>
     Public Sub BrowseResults()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -60,7 +60,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S17: all rows checked and unchecked, one row by a click on its box, and one by the context menu.
+    ' All rows checked and unchecked, one row by a click on its box, and one by the context menu.
     <Fact>
     Public Sub CheckRows()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -85,7 +85,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S18: the preview shows the current row's schedule, faculty, difficulty, format, categories,
+    ' The preview shows the current row's schedule, faculty, difficulty, format, categories,
     ' memo, remark and short text.
     <Fact>
     Public Sub PreviewOfCurrentRow()
@@ -104,7 +104,7 @@ Public Class MainViewTests
         End Using
     End Sub
 
-    ' S19: an unlocked memo is saved on LostFocus into the index, the master database and the grid
+    ' An unlocked memo is saved on LostFocus into the index, the master database and the grid
     ' row, here after the grid was sorted by a click on a column header.
     <Fact>
     Public Sub MemoIsSavedInBothDatabases()
@@ -131,7 +131,7 @@ Public Class MainViewTests
         Sandbox.Install()
     End Sub
 
-    ' S20: the preview and search panes hide and show again, and the short text grows.
+    ' The preview and search panes hide and show again, and the short text grows.
     <Fact>
     Public Sub PanesHideAndShow()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()

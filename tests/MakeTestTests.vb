@@ -1,6 +1,6 @@
 Imports Xam07M_S
 
-' S31: making a test (btnMakeTest -> frmMakeTestWiz), then the history tree.
+' Making a test (btnMakeTest -> frmMakeTestWiz), then the history tree.
 Public Class MakeTestTests
 
     ' Two tray rows, one from 2003 (【ｎ】 bookmarks) and one from 2006 (one file per question):
@@ -23,7 +23,7 @@ Public Class MakeTestTests
                                w.OnForm = Nothing
                                frm.Controls("txtSetName").Text = ""
                                CType(frm.Controls("btnOK"), Button).PerformClick()
-                               frm.Controls("txtSetName").Text = "S31テスト"
+                               frm.Controls("txtSetName").Text = "作成テスト"
                                CType(frm.Controls("btnOK"), Button).PerformClick()
                            End Sub
                 Console.SetOut(out)
@@ -44,11 +44,11 @@ Public Class MakeTestTests
                     Assert.True(iAt >= 0, sPart & vbLf & sDoc)
                 Next
 
-                Assert.Equal("4|3|D001M12|S31テスト" & vbLf & "5|3|G005M11|S31テスト", _
+                Assert.Equal("4|3|D001M12|作成テスト" & vbLf & "5|3|G005M11|作成テスト", _
                              Sandbox.Sql("Index.mdb", "SELECT TestKey,TestID,DaimonNo,SetName FROM TestLogIndex WHERE TestID=3 ORDER BY TestKey"))
                 Dim nDay As TreeNode = f.tvHistory.Nodes(0)
                 Assert.Equal(Today.ToString("yyyy/MM/dd"), nDay.Text)
-                Assert.Equal("S31テスト", nDay.Nodes(0).Text)
+                Assert.Equal("作成テスト", nDay.Nodes(0).Text)
                 Assert.Equal(2, nDay.Nodes(0).Nodes.Count)
             End Using
         Finally

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xam07M_S
 
-''' <summary>S21-S26: a question's material (PDF, text, word processor, audio) from dgResult and dgWel.</summary>
+''' <summary>A question's material (PDF, text, word processor, audio) from dgResult and dgWel.</summary>
 Public Class MaterialTests
 
     ''' <summary>Starts the main window with the word processor sWpApp and makes the row of sDaimonNo
@@ -59,9 +59,9 @@ Public Class MaterialTests
         End Try
     End Function
 
-    ' S21: the exam's PDF (first six characters of the question code & "0.PDF"), by button.
+    ' The exam's PDF (first six characters of the question code & "0.PDF"), by button.
     <Fact>
-    Public Sub S21_PdfOpensTheExamPdf()
+    Public Sub PdfOpensTheExamPdf()
         Using w As New DialogWatcher, f As frmMain = Start("G005M12", False)
             Assert.True(f.btnDispPDF.Enabled)
             Assert.EndsWith("/Data2006/PDF/G005/G005M10.PDF", Started("Data2006/PDF/G005/G005M10.PDF", Sub() f.btnDispPDF.PerformClick()))
@@ -69,18 +69,18 @@ Public Class MaterialTests
         End Using
     End Sub
 
-    ' S22: the question's text from the test tray, by context menu.
+    ' The question's text from the test tray, by context menu.
     <Fact>
-    Public Sub S22_TextOpensTheQuestionText()
+    Public Sub TextOpensTheQuestionText()
         Using w As New DialogWatcher, f As frmMain = Start("D001M12", True)
             Assert.EndsWith("/Data2003/TXT/D001/D001M12.TXT", Started("Data2003/TXT/D001/D001M12.TXT", Sub() f.conMenuTray_Text.PerformClick()))
             Assert.Empty(w.Messages)
         End Using
     End Sub
 
-    ' S22 without material: the button is off and the menu shows the code's own message.
+    ' Text without material: the button is off and the menu shows the code's own message.
     <Fact>
-    Public Sub S22_MissingTextShowsMessage()
+    Public Sub MissingTextShowsMessage()
         Using w As New DialogWatcher, f As frmMain = Start("D004M11", False)
             Assert.False(f.btnDispText.Enabled)
             f.conMenuResult_Text.PerformClick()
@@ -88,10 +88,10 @@ Public Class MaterialTests
         End Using
     End Sub
 
-    ' S23 before 2004: a new document from the template holding the title, then the question and
+    ' Before 2004: a new document from the template holding the title, then the question and
     ' its answer copied between the bookmarks of the exam's one file.
     <Fact>
-    Public Sub S23_Before2004BuildsTheQuestionFromTheTemplate()
+    Public Sub Before2004BuildsTheQuestionFromTheTemplate()
         Using w As New DialogWatcher, f As frmMain = Start("D001M12", False)
             Dim s As String = WpOutput(Sub() f.btnDispWpApp.PerformClick())
             Assert.Contains("Word: new document from template " & Sandbox.InstallDir & "/Temp\Word\B5縦-無地.dot" & vbLf & _
@@ -103,9 +103,9 @@ Public Class MaterialTests
         End Using
     End Sub
 
-    ' S24 from 2004 on, in Ichitaro from the tray: the whole exam, each question file after the title.
+    ' From 2004 on, in Ichitaro from the tray: the whole exam, each question file after the title.
     <Fact>
-    Public Sub S24_WholeExamInIchitaro()
+    Public Sub WholeExamInIchitaro()
         Using w As New DialogWatcher, f As frmMain = Start("G005M12", True, "Ichitaro")
             Dim s As String = WpOutput(Sub() f.conMenuTray_WpAll.PerformClick())
             Assert.Contains("Ichitaro: new document from template " & Sandbox.InstallDir & "/Temp\Ichitaro\B5縦-無地.jtt", s)
@@ -117,9 +117,9 @@ Public Class MaterialTests
         End Using
     End Sub
 
-    ' S25 from 2004 on: the question's file opened read-only with the cursor at its answer.
+    ' From 2004 on: the question's file opened read-only with the cursor at its answer.
     <Fact>
-    Public Sub S25_AnswerOpensTheFileAtTheAnswer()
+    Public Sub AnswerOpensTheFileAtTheAnswer()
         Using w As New DialogWatcher, f As frmMain = Start("G005M13", False)
             Dim s As String = WpOutput(Sub() f.btnDispWpAppAns.PerformClick())
             Assert.StartsWith("Word: " & Sandbox.InstallDir & "/Data2006\Word\G005\G005M13.DOC (read-only)" & vbLf & "【問題】", s)
@@ -128,9 +128,9 @@ Public Class MaterialTests
         End Using
     End Sub
 
-    ' S26: the question's audio, through the handler of the button the designer hides.
+    ' The question's audio, through the handler of the button the designer hides.
     <Fact>
-    Public Sub S26_AudioPlaysTheQuestionMp3()
+    Public Sub AudioPlaysTheQuestionMp3()
         Using w As New DialogWatcher, f As frmMain = Start("D001M11", False)
             Dim h As MethodInfo = f.GetType().GetMethod("btnListenSound_Click", BindingFlags.NonPublic Or BindingFlags.Instance)
             Assert.EndsWith("/Data2003/voice/D001/D001M11.mp3", Started("Data2003/voice/D001/D001M11.mp3", _

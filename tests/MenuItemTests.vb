@@ -38,7 +38,7 @@ Public Class MenuItemTests
         Return iCount
     End Function
 
-    ' S36, S37: the history exported to CSV imports back into the history tree as new sets.
+    ' The history exported to CSV imports back into the history tree as new sets.
     <Fact>
     Public Sub HistoryExportImportsBackIntoTree()
         Dim f As frmMain = Sandbox.OpenMain()
@@ -72,7 +72,7 @@ Public Class MenuItemTests
         End Try
     End Sub
 
-    ' S38: the search results are written as CSV without the check column; over 1000 rows are refused.
+    ' The search results are written as CSV without the check column; over 1000 rows are refused.
     <Fact>
     Public Sub ResultExportWritesTheListedRows()
         Dim f As frmMain = Sandbox.OpenMain()
@@ -102,7 +102,7 @@ Public Class MenuItemTests
         End Try
     End Sub
 
-    ' S43 File > 終了 closes the main window.
+    ' File > 終了 closes the main window.
     <Fact>
     Public Sub ExitClosesMainWindow()
         Dim f As frmMain = Sandbox.OpenMain()
@@ -110,7 +110,7 @@ Public Class MenuItemTests
         Assert.True(f.IsDisposed)
     End Sub
 
-    ' S43 File > PDF/Word/一太郎/ライブラリを開く: the dialog starts in the newest set-up year's folder
+    ' File > PDF/Word/一太郎/ライブラリを開く: the dialog starts in the newest set-up year's folder
     ' (the template folder for the library) and the chosen file is opened.
     <Theory>
     <InlineData("MenuFOpenPDF", "Data2006/PDF", "zz.pdf")>
@@ -140,7 +140,7 @@ Public Class MenuItemTests
         Assert.True(If(sName.EndsWith(".pdf"), Started(sMenu), oNew.ToString().Contains(sFile)))
     End Sub
 
-    ' S43 Tools > 問題データのインストール starts the copy tool beside the menu.
+    ' Tools > 問題データのインストール starts the copy tool beside the menu.
     <Fact>
     Public Sub InstallDataStartsCopyTool()
         Dim f As frmMain = Sandbox.OpenMain()
@@ -154,7 +154,7 @@ Public Class MenuItemTests
         End Try
     End Sub
 
-    ' S43 Help > はじめに/操作方法/PDFマニュアル: the menu's "not found" message while the file is
+    ' Help > はじめに/操作方法/PDFマニュアル: the menu's "not found" message while the file is
     ' missing, then the file is started.
     <Theory>
     <InlineData("MenuHAtFirst", "HtmlFiles/index.htm", "ファイル(index.htm)が見つかりません")>
@@ -178,7 +178,7 @@ Public Class MenuItemTests
         End Try
     End Sub
 
-    ' S43 Help > ユーザーページ starts URL_INFO. Mono runs a URL as a path relative to the current
+    ' Help > ユーザーページ starts URL_INFO. Mono runs a URL as a path relative to the current
     ' folder, so a recorder at that relative path sees the start.
     <Fact>
     Public Sub UserPageStartsInfoUrl()

@@ -1,10 +1,10 @@
 Imports Microsoft.Win32
 Imports Xam07M_S
 
-' S39 Options, S41 the user registration page, S42 the version dialog.
+' Options, the user registration page and the version dialog.
 Public Class OptionTests
 
-    ' S39: MenuTOption shows the settings; OK with no year ticked says so and brings the year page
+    ' MenuTOption shows the settings; OK with no year ticked says so and brings the year page
     ' to the front; OK then saves, reads back and, the years having changed, offers the restart.
     <Fact>
     Public Sub OptionShowsSavesAndOffersRestart()
@@ -46,7 +46,7 @@ Public Class OptionTests
         End Try
     End Sub
 
-    ' S41: the user registration page InstallDirMain\HtmlFiles\regist.htm is started.
+    ' The user registration page InstallDirMain\HtmlFiles\regist.htm is started.
     <Fact>
     Public Sub UserRegistStartsThePage()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -65,7 +65,7 @@ Public Class OptionTests
         End Using
     End Sub
 
-    ' S42: the version dialog shows the subject's name, the user and the company from the settings.
+    ' The version dialog shows the subject's name, the user and the company from the settings.
     <Fact>
     Public Sub VersionShowsSubjectUserAndCompany()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()

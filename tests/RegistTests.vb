@@ -4,7 +4,7 @@ Imports Xam07M_S
 
 Public Class RegistTests
 
-    ' S40: Help > キー登録 stores the ID and key where ReadRegistry reads them; an empty key is refused.
+    ' Help > キー登録 stores the ID and key where ReadRegistry reads them; an empty key is refused.
     <Fact>
     Public Sub KeyRegistrationStoresIdAndKey()
         Dim f As frmMain = Sandbox.OpenMain()
@@ -49,7 +49,7 @@ Public Class RegistTests
         End Try
     End Function
 
-    ' S27: the question-info page refuses without a valid registration and opens nothing.
+    ' The question-info page refuses without a valid registration and opens nothing.
     <Fact>
     Public Sub InfoPageRefusesWithoutValidKey()
         Dim f As frmMain = Sandbox.OpenMain()

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Xam07M_S
 
 ''' <summary>
-''' Search jobs S1-S13 through frmMain's own controls on the sample install; each test checks the
+''' Searches through frmMain's own controls on the sample install; each test checks the
 ''' 問題ｺｰﾄﾞ (DaimonNo) of the rows found in dgResult.
 ''' </summary>
 Public Class SearchTests
@@ -20,10 +20,10 @@ Public Class SearchTests
         Return String.Join(",", From o As Object In list Select CStr(o))
     End Function
 
-    ' S1: free word in the memo, Enter in cboFreeWord; the word is saved in KeyIndex and only the
+    ' Free word in the memo, Enter in cboFreeWord; the word is saved in KeyIndex and only the
     ' newest 20 keywords are kept (the oldest sample keyword 接線 goes).
     <Fact>
-    Public Sub S1_FreeWordMemoSavesKeywordKeepingNewest20()
+    Public Sub FreeWordMemoSavesKeywordKeepingNewest20()
         Try
             Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
                 f.rdoMemo.Checked = True
@@ -49,9 +49,9 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' S1 with the other targets, through btnGo.
+    ' Free word with the other targets, through btnGo.
     <Fact>
-    Public Sub S1_FreeWordUniversityQuestionCategory()
+    Public Sub FreeWordUniversityQuestionCategory()
         Try
             Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
                 f.rdoDaigaku.Checked = True
@@ -73,9 +73,9 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' S1b: the keyword list newest first, or in 50音 order as Jet sorts it (kanji by reading).
+    ' The keyword list newest first, or in 50音 order as Jet sorts it (kanji by reading).
     <Fact>
-    Public Sub S1b_KeywordListOrder()
+    Public Sub KeywordListOrder()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.rdoHidukeJun.Checked = True
             Assert.Equal("面積,確率,接線", Items(f.cboFreeWord.Items))
@@ -84,9 +84,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S2 year and S3 school type, one after the other.
+    ' Year, then school type, one after the other.
     <Fact>
-    Public Sub S2_S3_YearThenSchoolType()
+    Public Sub YearThenSchoolType()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKNendo2003)
             Assert.Equal("D001M11,D001M12,D001M13,D002M11,D002M12,D003M11,D003M12,D003M13,D004M11", Codes(f.dgResult))
@@ -97,7 +97,7 @@ Public Class SearchTests
 
     ' A condition that matches nothing says so and rolls back: 2006 and 国立 has no rows.
     <Fact>
-    Public Sub S3_NoRecordRollsBack()
+    Public Sub NoRecordRollsBack()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKNendo2006)
             Click(f.btnJKKousyuKokuritu)
@@ -107,9 +107,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S4 edited, S5 answer, S6 memo.
+    ' Edited, answer, memo.
     <Fact>
-    Public Sub S4_S5_S6_EditedAnswerMemo()
+    Public Sub EditedAnswerMemo()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             Click(f.btnJKHensyuNasi)
             Assert.Equal("D002M12,D004M11,G006M12,G008M12", Codes(f.dgResult))
@@ -124,9 +124,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S7 category: 数学Ⅰ, 大分類 方程式と不等式, then NOT 中分類 二次方程式.
+    ' Category: 数学Ⅰ, 大分類 方程式と不等式, then NOT 中分類 二次方程式.
     <Fact>
-    Public Sub S7_CategoryAndNot()
+    Public Sub CategoryAndNot()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage2
             f.rdoKamoku_1.Checked = True
@@ -142,9 +142,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S8 difficulty (難しい or やや難しい), then its NOT.
+    ' Difficulty (難しい or やや難しい), then its NOT.
     <Fact>
-    Public Sub S8_DifficultyAndNot()
+    Public Sub DifficultyAndNot()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage3
             f.lboxJKNanido.SetSelected(2, True)
@@ -160,9 +160,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S9 answer format 記述 (also 記述・穴埋め), then NOT 記述 or マーク.
+    ' Answer format 記述 (also 記述・穴埋め), then NOT 記述 or マーク.
     <Fact>
-    Public Sub S9_AnswerFormatAndNot()
+    Public Sub AnswerFormatAndNot()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage4
             f.lboxJKKaitou.SetSelected(0, True)
@@ -177,9 +177,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S10 schedule: March, then 後期; C方式; 前期.
+    ' Schedule: March, then 後期; C方式; 前期.
     <Fact>
-    Public Sub S10_Schedule()
+    Public Sub Schedule()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage8
             Click(f.btnJKMar)
@@ -195,9 +195,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S11 faculty: the whole 医療系, then 理工系 / 工学・情報.
+    ' Faculty: the whole 医療系, then 理工系 / 工学・情報.
     <Fact>
-    Public Sub S11_Faculty()
+    Public Sub Faculty()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage7
             Assert.Equal("理工系,医療系", Items(f.cmbJKKeitou.Items))
@@ -212,10 +212,10 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S12 university by kana: the whole さ行, then か行 / き, then the whole あ行 (関西大学 filed
+    ' University by kana: the whole さ行, then か行 / き, then the whole あ行 (関西大学 filed
     ' under お for this test).
     <Fact>
-    Public Sub S12_UniversityByKana()
+    Public Sub UniversityByKana()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage6
             f.cmbJKKanaGyou.SelectedItem = "さ行"
@@ -238,9 +238,9 @@ Public Class SearchTests
         End Using
     End Sub
 
-    ' S13 region: the whole 関東, then 近畿 / 大阪府.
+    ' Region: the whole 関東, then 近畿 / 大阪府.
     <Fact>
-    Public Sub S13_Region()
+    Public Sub Region()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
             f.TabCtrKensakuJoken.SelectedTab = f.TabPage5
             Assert.Equal("関東,近畿", Items(f.cmbJKchiiki.Items))

@@ -2,7 +2,7 @@ Imports Xam07M_S
 
 Public Class StartTests
 
-    ' S0: the main window starts on the sample install with every sample record, the condition
+    ' The main window starts on the sample install with every sample record, the condition
     ' trail at its root, the lists and the history tree filled, and no message.
     <Fact>
     Public Sub MainWindowStartsOnSampleData()
@@ -21,7 +21,7 @@ Public Class StartTests
         End Using
     End Sub
 
-    ' S0: the splash is drawn before the main window's long load.
+    ' The splash is drawn before the main window's long load.
     <Fact>
     Public Sub SplashIsDrawnDuringTheLoad()
         Sandbox.Ensure()
@@ -35,7 +35,7 @@ Public Class StartTests
         End Using
     End Sub
 
-    ' S0: with a selected year's data folder missing, キャンセル in frmDataRef ends the program
+    ' With a selected year's data folder missing, キャンセル in frmDataRef ends the program
     ' cleanly (the installed program in a process of its own, clicked with the real pointer).
     <Fact>
     Public Sub DataFolderCancelEndsTheProgram()

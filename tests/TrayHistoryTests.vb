@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xam07M_S
 
-' S28-S30 the test tray, S32-S35 the history tree.
+' The test tray and the history tree.
 Public Class TrayHistoryTests
 
     ' A mouse press on a cell of a row, and its release on upRow, through the grid's handlers.
@@ -17,7 +17,7 @@ Public Class TrayHistoryTests
         Run(f, "tvHistory_MouseDown", f.tvHistory, New MouseEventArgs(button, 1, b.X + 2, b.Y + 2, 0))
     End Sub
 
-    ' S28: checked rows go to the tray through btnPutTray; an unedited row is refused with its
+    ' Checked rows go to the tray through btnPutTray; an unedited row is refused with its
     ' message, and column 24 holds the current condition.
     <Fact>
     Public Sub PutTrayAddsCheckedEditedRows()
@@ -33,7 +33,7 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S28: a row dragged from dgResult onto dgWel with the real pointer, a double click on a row
+    ' A row dragged from dgResult onto dgWel with the real pointer, a double click on a row
     ' header and the context menu each add that row; a question already in the tray and an
     ' unedited one are refused.
     <Fact>
@@ -64,7 +64,7 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S29, S30: btnDown and a drag inside the tray reorder it; btnClearAll empties it
+    ' btnDown and a drag inside the tray reorder it; btnClearAll empties it
     ' after asking.
     <Fact>
     Public Sub TrayReorderAndClear()
@@ -91,7 +91,7 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S32, S33: the history tree shows date -> set -> question from TestLogIndex; a set goes back
+    ' The history tree shows date -> set -> question from TestLogIndex; a set goes back
     ' into the tray through the context menu with its memo, a question through a double click.
     <Fact>
     Public Sub HistoryTreeAndBackIntoTray()
@@ -114,7 +114,7 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S33: a history set dragged onto the tray with the real pointer puts its questions there.
+    ' A history set dragged onto the tray with the real pointer puts its questions there.
     <Fact>
     Public Sub HistorySetDraggedIntoTray()
         Using w As New DialogWatcher, f As frmMain = Sandbox.OpenMain()
@@ -127,7 +127,7 @@ Public Class TrayHistoryTests
         End Using
     End Sub
 
-    ' S34: a set renamed in the tree's own label edit to a name that its date already holds is
+    ' A set renamed in the tree's own label edit to a name that its date already holds is
     ' refused with its message, and the tree keeps the old name.
     <Fact>
     Public Sub RefusedRenameKeepsTheOldLabel()
@@ -150,7 +150,7 @@ Public Class TrayHistoryTests
         End Try
     End Sub
 
-    ' S34, S35: a set is renamed through the label edit, then a question and a whole date are
+    ' A set is renamed through the label edit, then a question and a whole date are
     ' deleted through the menu; TestLogIndex follows and the tree is redrawn.
     <Fact>
     Public Sub HistoryRenameAndDelete()

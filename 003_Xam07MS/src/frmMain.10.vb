@@ -419,7 +419,7 @@ Partial Public Class frmMain
 
         Dim sFileName, sDaimonPos As String
         Dim iLineNum, iYear As Integer
-        Dim iDaimonPos As Integer
+        Dim iFileID As Integer
 
         'データグリッドから削った全角スペース分を追加
         Dim sTitle As String
@@ -432,10 +432,10 @@ Partial Public Class frmMain
         Try
             iLineNum = GetSelectedLine_dbResult(DataGrid)
             sFileName = GetStringFromDataGrid(DataGrid, iLineNum, 21)        '問題テキストファイル名(問題小分類コード+枝番号+ファイル番号)
-            sDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, 9)            '問題位置番号
+            sDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnDaimonID)            '問題位置番号
             ' Column 23 must convert to Integer. Otherwise the implicit conversion throws, the
             ' error box is shown, and RetVal stays True.
-            iDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnFileID)           '問題位置番号
+            iFileID = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnFileID)           'ファイルID
             iYear = GetYearByFileName(sFileName)
 
             ' The year from GetYearByFileName decides the file layout. 2004 and later uses
@@ -511,7 +511,7 @@ Partial Public Class frmMain
         RetVal = True
         Dim sFileName, sDaimonPos As String
         Dim iYear As Integer
-        Dim iDaimonPos As Integer
+        Dim iFileID As Integer
 
         'データグリッドから削った全角スペース分を追加
         Dim sTitle As String
@@ -523,8 +523,8 @@ Partial Public Class frmMain
 
         Try
             sFileName = GetStringFromDataGrid(DataGrid, iLineNum, 21)        '問題テキストファイル名(問題小分類コード+枝番号+ファイル番号)
-            sDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, 9)            '問題位置番号
-            iDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnFileID)           '問題位置番号
+            sDaimonPos = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnDaimonID)            '問題位置番号
+            iFileID = GetStringFromDataGrid(DataGrid, iLineNum, pv_ciColumnFileID)           'ファイルID
             iYear = GetYearByFileName(sFileName)
 
             If iYear >= 2004 Then

@@ -429,7 +429,6 @@ Partial Public Class frmMain
         Dim bAllEditFlg As Boolean
         Dim bEditFlg As Boolean
         Dim bWpFileErrFlg As Boolean
-        Dim sFiles(7) As String
         Dim oDataset As DataSet
         Dim oDataTable As DataTable
 
@@ -553,9 +552,9 @@ Partial Public Class frmMain
             If Trim(pv_sNowJK) = "" Then
                 ' A blank pv_sNowJK is stored as a single space, so column 24 of a tray row is
                 ' never empty.
-                sFiles(24) = " "
+                sFiles(pb_ciKensakuJokenColNum) = " "
             Else
-                sFiles(24) = pv_sNowJK
+                sFiles(pb_ciKensakuJokenColNum) = pv_sNowJK
             End If
             '-------------------------------------------------------------
             '   ＥＮＤ
@@ -744,10 +743,10 @@ Partial Public Class frmMain
             '-------------------------------------------------------------
             '   ＳＴ：フォーカス情報を初期化:結果ペインを編集ペインに設定
             '-------------------------------------------------------------
-            If pv_iActiveGrid <> 0 Then
+            If pv_iActiveGrid <> tpcNum.dpResults Then
                 ' 0 marks the result pane as active. The recoloring below runs only on a switch,
                 ' and that is the only case that returns True.
-                pv_iActiveGrid = 0
+                pv_iActiveGrid = tpcNum.dpResults
 
                 With dgWel
                     ' The inactive tray keeps a light gray selection, so the user can still see

@@ -264,7 +264,7 @@ Partial Public Class frmMain
         Me.txtBunrui8.Name = "txtBunrui8"
         Me.txtBunrui8.ReadOnly = True
         Me.txtBunrui8.Size = New System.Drawing.Size(128, 19)
-        Me.txtBunrui8.TabIndex = pv_ciColumnFileID
+        Me.txtBunrui8.TabIndex = 23
         Me.txtBunrui8.Text = ""
         Me.lblMdsiBunrui8.Location = New System.Drawing.Point(180, 231)
         Me.lblMdsiBunrui8.Name = "lblMdsiBunrui8"

@@ -277,10 +277,9 @@ Partial Public Class frmMain
         Dim iChkCount As Integer
         Dim iCount As Integer
         Dim i, j As Integer
-        Dim iStart As Integer
         iCount = Me.GetMaxRow(dgWel)
         If iCount = 0 Then
-            MsgBox("作成する問題をテストトレイに追加してください", 48, "エラー")
+            MsgBox("作成する問題をテストトレイに追加してください", MsgBoxStyle.Exclamation, "エラー")
             Exit Sub
         End If
 
@@ -293,10 +292,10 @@ Partial Public Class frmMain
         Next
 
         If iChkCount = 0 Then
-            MsgBox("チェックが１つもつけられていません", 48, "エラー")
+            MsgBox("チェックが１つもつけられていません", MsgBoxStyle.Exclamation, "エラー")
             Exit Sub
         ElseIf iChkCount > 20 Then '100から変更 Nov26,2007
-            MsgBox("１度にテスト作成できるのは２０までです", 48, "エラー")
+            MsgBox("１度にテスト作成できるのは２０までです", MsgBoxStyle.Exclamation, "エラー")
             Exit Sub
         Else
             ' Sized from the first pass, with one row per checked question. The second dimension
@@ -346,7 +345,7 @@ Partial Public Class frmMain
 
             ' 36 is Yes/No buttons with the question icon. Only No cancels.
             If MsgBoxResult.No = _
-                MsgBox("トレイにある問題を削除しますか？", 36, "確認") Then
+                MsgBox("トレイにある問題を削除しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "確認") Then
                 Exit Sub
             End If
 
@@ -364,8 +363,8 @@ Partial Public Class frmMain
 
             dgWel.SetDataBinding(aDataSet, "t_Wel")
 
-            'Bind後、Combo1列目をNonEditableに設定
-            pv_iActiveGrid = 1
+            'Bind後、一旦トレイ側にしてから結果グリッドをアクティブに切り替える
+            pv_iActiveGrid = tpcNum.dpWel
             Me.grdResultActive()
 
         Catch ex As Exception

@@ -125,9 +125,9 @@ Partial Public Class frmMain
                      End If
                 End With
                 ' The later checks run after the computed button states, so they override them. A
-                ' file kind of 2000 always turns text display off, whatever DispTxtFile returned.
-                Dim iFileKbn As Integer = grdData(r, 3)
-                If iFileKbn = 2000 Then
+                ' year of 2000 always turns text display off, whatever DispTxtFile returned.
+                Dim iYear As Integer = grdData(r, 3)
+                If iYear = 2000 Then
                     With btnDispText
                         .BackgroundImage = imgShowText.Images(0)
                         .Enabled = False
@@ -135,7 +135,7 @@ Partial Public Class frmMain
                     MenuEEditText.Enabled = False
                 End If
                 '2007.08.30する前は無条件に表示
-                If Not IsDataSetup(iFileKbn) Then
+                If Not IsDataSetup(iYear) Then
                     'データ未設定ならば全ボタン使用不可
                     With btnDispPDF
                         .BackgroundImage = imgShowPDF.Images(0)
@@ -216,8 +216,8 @@ Partial Public Class frmMain
         Dim sDaimonNo As String = ""
         Dim mConn As New OleDbConnection
         Dim mCom As OleDbCommand
-        Dim mRow As System.Data.DataSet
-        Dim nRow As System.Data.DataSet
+        Dim dsResult As System.Data.DataSet
+        Dim dsWel As System.Data.DataSet
         Dim oTable1 As DataTable
         Dim oTable2 As DataTable
         
@@ -233,9 +233,9 @@ Partial Public Class frmMain
             '------------------
             Select Case pv_iActiveGrid
                 ' The row comes from the grid named by pv_iActiveGrid, not from the sender.
-                Case 0
+                Case tpcNum.dpResults
                     iRow = dgResult.CurrentCell.RowNumber
-                Case 1
+                Case tpcNum.dpWel
                     iRow = dgWel.CurrentCell.RowNumber
                 Case Else
                     Exit Sub
@@ -251,12 +251,12 @@ Partial Public Class frmMain
             sSQL = "UPDATE MainIndex SET " & _
                     "MainMemo=? "
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     ' Both branches build the same WHERE clause. Only the grid that supplies the
                     ' key in column 21 differs. Appending "" turns a null cell into an empty key.
                     sDaimonNo = GetStringFromDataGrid(dgResult, iRow, 21) & ""
-                Case 1
+                Case tpcNum.dpWel
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     sDaimonNo = GetStringFromDataGrid(dgWel, iRow, 21) & ""
                 End Select
@@ -293,13 +293,13 @@ Partial Public Class frmMain
             Me.SuspendLayout()
             ' Both grids must be bound to a DataSet whose table name is the grid's DataMember.
             ' Otherwise the cast or the table lookup throws and the message below is shown.
-            mRow = dgResult.DataSource
-            nRow = dgWel.DataSource
-            oTable1 = mRow.Tables(dgResult.DataMember)
-            oTable2 = nRow.Tables(dgWel.DataMember)
+            dsResult = dgResult.DataSource
+            dsWel = dgWel.DataSource
+            oTable1 = dsResult.Tables(dgResult.DataMember)
+            oTable2 = dsWel.Tables(dgWel.DataMember)
             
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     ' The grid may be sorted, so its current row is looked up in the table.
                     iRow = oTable1.Rows.IndexOf(CType(Me.BindingContext(dgResult.DataSource, dgResult.DataMember).Current, DataRowView).Row)
                     'ワークデータへの設定
@@ -313,7 +313,7 @@ Partial Public Class frmMain
                             oTable2.Rows(i).Item(20) = Replace(strtmp1, "''", "'", 1, -1, CompareMethod.Text)
                         End If
                     Next
-                Case 1
+                Case tpcNum.dpWel
                     'お気に入りワークへの設定
                     oTable2.Rows(iRow).Item(20) = Replace(strtmp1, "''", "'", 1, -1, CompareMethod.Text)
                     '検索結果ワークへの設定
@@ -356,9 +356,9 @@ Partial Public Class frmMain
             '選択中行の確認
             '------------------
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     iRow = dgResult.CurrentCell.RowNumber
-                Case 1
+                Case tpcNum.dpWel
                     iRow = dgWel.CurrentCell.RowNumber
                 Case Else
                     Exit Sub
@@ -374,10 +374,10 @@ Partial Public Class frmMain
             sSQL = "UPDATE MainIndex SET " & _
                     "ExamText=? "
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     sDaimonNo = GetStringFromDataGrid(dgResult, iRow, 21) & ""
-                Case 1
+                Case tpcNum.dpWel
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     sDaimonNo = GetStringFromDataGrid(dgWel, iRow, 21) & ""
             End Select
@@ -433,9 +433,9 @@ Partial Public Class frmMain
             '選択中行の確認
             '------------------
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     iRow = dgResult.CurrentCell.RowNumber
-                Case 1
+                Case tpcNum.dpWel
                     iRow = dgWel.CurrentCell.RowNumber
                 Case Else
                     Exit Sub
@@ -451,10 +451,10 @@ Partial Public Class frmMain
             sSQL = "UPDATE MainIndex SET " & _
                     "ExtraMemo=? "
             Select Case pv_iActiveGrid
-                Case 0
+                Case tpcNum.dpResults
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     sDaimonNo = GetStringFromDataGrid(dgResult, iRow, 21) & ""
-                Case 1
+                Case tpcNum.dpWel
                     sSQL = sSQL & "WHERE DaimonNo=?"
                     sDaimonNo = GetStringFromDataGrid(dgWel, iRow, 21) & ""
             End Select
@@ -542,7 +542,7 @@ Partial Public Class frmMain
             'ファイルID
             iFileID = CInt(GetStringFromDataGrid(oDataGrid, iRow, pv_ciColumnFileID))
             '大問ID
-            iDaimonID = CInt(mdlCommon.GetStringFromDataGrid(oDataGrid, iRow, 9))
+            iDaimonID = CInt(mdlCommon.GetStringFromDataGrid(oDataGrid, iRow, pv_ciColumnDaimonID))
 
             Exit Sub
 
@@ -654,66 +654,64 @@ Partial Public Class frmMain
     '****************************************************
     Private Sub SetDataGrid1()
         '
-        Dim i As Integer
         Dim colwRows1(24) As Integer
-        ' lRows1 refers to the same array as colwRows1, not a copy. The 25 widths, indexes 0 to
-        ' 24, must cover every index up to UBound(pb_sMappingNameTbl1), or the .Width line throws.
-        Dim lRows1() As Integer = colwRows1
+        ' The 25 widths, indexes 0 to 24, must cover every index up to UBound(pb_sMappingNameTbl1),
+        ' or the .Width line throws.
         Dim clm1() As System.Windows.Forms.DataGridColumnStyle
         Dim TS1 As System.Windows.Forms.DataGridTableStyle = New System.Windows.Forms.DataGridTableStyle
         Dim f As Integer
-        'DaimonNo      String
+        'ﾁｪｯｸ
         colwRows1(0) = 35
-        'FileID        Long     4Byte
+        '編集
         colwRows1(1) = 35
-        'Serial_Test   Long     4Byte
+        '解答
         colwRows1(2) = 35
-        'PageNo        Long     4Byte
+        '年度
         colwRows1(3) = 35
-        'BunyaName     String    20Byte
+        '校種
         colwRows1(4) = 50
         
-        'Level         Long      4Byte
+        '県名
         colwRows1(5) = 50
-        'GeneralName   String    50Byte
+        '大学
         colwRows1(6) = 80
-        'DetailName    String   100Byte
+        '学部学科
         colwRows1(7) = 90
-        'StrutName     String   100Byte
+        '日程
         colwRows1(8) = 80
-        'Page          long      4Byte
+        '大問
         colwRows1(9) = 35
-        'StudentName   String   100Byte
+        '分類１
         colwRows1(10) = 100
-        'YearName      String   100Byte
+        '分類２
         colwRows1(11) = 100
-        'TermName      String   100Byte
+        '分類３
         colwRows1(12) = 100
-        'Test_DivName  String   100Byte
+        '分類４
         colwRows1(13) = 100
-        'Range         String   100Byte
+        '分類５
         colwRows1(14) = 100
-        'Ans           String   100Byte
+        '分類６
         colwRows1(15) = 100
-        'TreeName      String   100Byte
+        '分類７
         colwRows1(16) = 100
-        'Ex_mahoSch    string   100Byte
+        '分類８
         colwRows1(17) = 100
-        'Btn_MeiwakuInfo String  十字キーボタン
+        '難易度
         colwRows1(18) = 50
-        'px_Mondai     boolean
+        '解答方式
         colwRows1(19) = 50
-        '変更のメモ
+        'メモ
         colwRows1(20) = 100
-        '関連オーディオID
+        '問題ｺｰﾄﾞ
         colwRows1(21) = 60
 
         '追加分
-        'FileKbn      Long     4Byte
+        'NyushiInfo
         colwRows1(22) = 0
-        'LibKbn       Long     4Byte
-        colwRows1(ciColumn_LibKbn_Result) = 0
-        'px_Sound     boolean
+        'FileID
+        colwRows1(23) = 0
+        '検索条件
         colwRows1(24) = 0
 
         'プロパティ設定
@@ -752,7 +750,7 @@ Partial Public Class frmMain
             With clm1(f)
                 .MappingName = pb_sMappingNameTbl1(f)
                 .HeaderText = pb_sMappingNameTbl1(f)
-                .Width = lRows1(f)
+                .Width = colwRows1(f)
                 .NullText = " "
                 .ReadOnly = True
             End With
@@ -769,69 +767,67 @@ Partial Public Class frmMain
 
         ' Index 0 selects dgResult in the LostFocus handlers. Index 1 selects dgWel, and any other
         ' value skips saving.
-        pv_iActiveGrid = 0
+        pv_iActiveGrid = tpcNum.dpResults
     End Sub
     
     '****************************************************
     '機能：お気に入り欄の表示
     '****************************************************
     Private Sub SetDataGrid2()
-        Dim i As Integer
         Dim colwRows1(24) As Integer
-        Dim lRows1() As Integer = colwRows1
         Dim f As Integer
         'List1 カラム幅
-        'DaimonNo      String
+        'ﾁｪｯｸ
         colwRows1(0) = 35
-        'FileID        Long     4Byte
+        '編集
         colwRows1(1) = 35
-        'Serial_Test   Long     4Byte
+        '解答
         colwRows1(2) = 35
-        'PageNo        Long     4Byte
+        '年度
         colwRows1(3) = 35
-        'BunyaName     String    20Byte
+        '校種
         colwRows1(4) = 50
-        'Level         Long      4Byte
+        '県名
         colwRows1(5) = 50
-        'GeneralName   String    50Byte
+        '大学
         colwRows1(6) = 80
-        'DetailName    String   100Byte
+        '学部学科
         colwRows1(7) = 90
-        'StrutName     String   100Byte
+        '日程
         colwRows1(8) = 80
-        'Page          long      4Byte
+        '大問
         colwRows1(9) = 0
-        'StudentName   String   100Byte
+        '分類１
         colwRows1(10) = 0
-        'YearName      String   100Byte
+        '分類２
         colwRows1(11) = 0
-        'TermName      String   100Byte
+        '分類３
         colwRows1(12) = 0
-        'Test_DivName  String   100Byte
+        '分類４
         colwRows1(13) = 0
-        'Range         String   100Byte
+        '分類５
         colwRows1(14) = 0
-        'Ans           String   100Byte
+        '分類６
         colwRows1(15) = 0
-        'TreeName      String   100Byte
+        '分類７
         colwRows1(16) = 0
-        'Ex_mahoSch    string   100Byte
+        '分類８
         colwRows1(17) = 0
-        'Btn_MeiwakuInfo String  十字キーボタン
+        '難易度
         colwRows1(18) = 0
-        'px_Mondai     boolean
+        '解答方式
         colwRows1(19) = 0
-        '変更のメモ
+        'メモ
         colwRows1(20) = 0
-        '関連オーディオID
+        '問題ｺｰﾄﾞ
         colwRows1(21) = 0
 
         '追加分
-        'FileKbn      Long     4Byte
+        'NyushiInfo
         colwRows1(22) = 0
-        'LibKbn       Long     4Byte
-        colwRows1(ciColumn_LibKbn_Result) = 0
-        'px_Sound     boolean
+        'FileID
+        colwRows1(23) = 0
+        '検索条件
         colwRows1(24) = 0
 
 
@@ -885,7 +881,7 @@ Partial Public Class frmMain
                 With clm1(f)
                     .MappingName = pb_sMappingNameTbl1(f)
                     .HeaderText = pb_sMappingNameTbl1(f)
-                    .Width = lRows1(f)
+                    .Width = colwRows1(f)
                     .NullText = " "
                     .ReadOnly = True
                 End With

@@ -284,7 +284,7 @@ Partial Public Class frmMain
 #Region " 宣言文 "
 
     Private pv_frmStartUp As frmStartUp
-    Private pv_sNowJK As String           '(採録)学習No.
+    Private pv_sNowJK As String           '現在の検索ツリー条件 (トレイ行の検索条件列に記録)
     Private pv_iPreviewWidth As Integer       ' プレビューの幅
 
     ''' <summary>
@@ -296,7 +296,7 @@ Partial Public Class frmMain
 
     'プレビュー領域 関連
     Private pv_bAllowDragDrop As Boolean
-    Private pv_sWhichDragFrom As String   'ドラッグされた要素の行番号
+    Private pv_sWhichDragFrom As String   'ドラッグ元 ("Result"=検索結果グリッド / "History"=履歴ツリー)
     Private pv_iWelMouseDownRow As Integer        '押されたマウスがあるROW番号
     Private pv_iWelMouseDownCol As Integer        '押されたマウスがあるCOLUMN番号
     Private pv_sTvFullPath As String
@@ -321,7 +321,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Const pv_ciColumnFileID As Integer = 23
     Private Const pv_ciColumnDaimonID As Integer = 9
-    Private Const ciColumn_LibKbn_Result As Integer = 23
 
     ' pv_iActiveGrid の値: 検索結果グリッド(dgResult)とテスト問題グリッド(dgWel)
     Private Enum tpcNum

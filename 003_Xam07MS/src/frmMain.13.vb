@@ -6,9 +6,6 @@ Partial Public Class frmMain
 #End Region
 #Region "変数定義"
 
-    '現在アクティブのグリッドはdgWel=1 , dgResult= 2
-    ' 選択ポインタ移動可能にするためのもの
-    Private d As Boolean
 
 #End Region
 
@@ -93,8 +90,8 @@ Partial Public Class frmMain
     Private Function grdWelActive() As Boolean
         grdWelActive = False
         Try
-            If Me.pv_iActiveGrid <> 1 Then
-                Me.pv_iActiveGrid = 1
+            If Me.pv_iActiveGrid <> tpcNum.dpWel Then
+                Me.pv_iActiveGrid = tpcNum.dpWel
                 With Me.dgResult
                     .TableStyles(0).SelectionBackColor = System.Drawing.Color.LightGray
                     .TableStyles(0).SelectionForeColor = System.Drawing.Color.Black
@@ -180,25 +177,25 @@ Partial Public Class frmMain
     Private Sub SetHistoryTree()
         Try
             Dim i As Integer
-            Dim sAllHistory As String
+            Dim sDate As String
             Dim UboundOfsAllHistory As Integer
             Dim sDaymon As String
             Dim iTestId As Integer
             Dim iOkId As Integer
             Dim sTestId As String
 
-            Dim sDaimonName As String
-            Dim sbAllHistoryString As String
+            Dim sPrevDate As String
+            Dim sErrNo As String
             Dim sHistoryMsg As String
             Dim ahiHistoryIndexes() As HISTORYINDEX
 
             Call CleartvHistory()
             Me.tvHistory.Refresh()
-            sbAllHistoryString = GetAllHistory(ahiHistoryIndexes, sHistoryMsg)
+            sErrNo = GetAllHistory(ahiHistoryIndexes, sHistoryMsg)
             ' GetAllHistory returns a non-empty string on failure. The tree stays cleared in that
             ' case.
-            If sbAllHistoryString <> "" Then 'エラー
-                MessageBox.Show("(SetHistoryTree)エラー番号：" & sbAllHistoryString _
+            If sErrNo <> "" Then 'エラー
+                MessageBox.Show("(SetHistoryTree)エラー番号：" & sErrNo _
                     & vbCrLf & sHistoryMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
@@ -207,10 +204,10 @@ Partial Public Class frmMain
 
             sDaymon = CStr(-1)
             For i = 0 To UboundOfsAllHistory
-                sAllHistory = Mid(ahiHistoryIndexes(i).dateDate.ToString("yyyy/MM/dd"), 1, 10)
-                If sDaimonName <> sAllHistory Then
-                    Me.tvHistory.Nodes.Add(sAllHistory)
-                    sDaimonName = sAllHistory
+                sDate = Mid(ahiHistoryIndexes(i).dateDate.ToString("yyyy/MM/dd"), 1, 10)
+                If sPrevDate <> sDate Then
+                    Me.tvHistory.Nodes.Add(sDate)
+                    sPrevDate = sDate
                     sDaymon = CStr(CDbl(sDaymon) + 1)
                     iTestId = 0
                     sTestId = CStr(-1)
@@ -293,20 +290,20 @@ Partial Public Class frmMain
     Private Sub tvHistory_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles tvHistory.AfterLabelEdit
         Dim objNode As System.Windows.Forms.TreeNode
         Dim sGetTpath As String
-        Dim sPath_afterKeep As String
-        Dim sKousyu As String
+        Dim sErrMsg As String
+        Dim sOrgLabel As String
         Dim hiKeep As HISTORYINDEX
         '編集後
         Dim sAftername As String   '編集後Node 名
         Dim sNewLabelMae As String '編集後ラベル  自分だけ
-        Dim tf As String
+        Dim sDate As String
         Try
 
             '編集直前のNodeをとりだす
             sGetTpath = Me.pv_TvnBeforeEditNode.FullPath
             '編集直後にこの部分にreturnされる
 
-            tf = Mid(sGetTpath, 1, sGetTpath.IndexOf("\"))
+            sDate = Mid(sGetTpath, 1, sGetTpath.IndexOf("\"))
             sAftername = e.Node.Text  '編集後Node 名
 
             sNewLabelMae = e.Label    '編集後ラベル  自分だけ
@@ -328,10 +325,10 @@ Partial Public Class frmMain
             ' The duplicate check compares full "date\name" paths. A name is rejected only when
             ' the same name already exists under the same date. The same name under another date
             ' is allowed.
-            sAftername = tf & "\" & sNewLabelMae '編集後Node 名
+            sAftername = sDate & "\" & sNewLabelMae '編集後Node 名
             For Each objNode In Me.tvHistory.Nodes
                 If Not ActRecursive(objNode, sAftername) Then
-                    MsgBox("同日、同名の名前がすでに登録されています", 48, "エラー")
+                    MsgBox("同日、同名の名前がすでに登録されています", MsgBoxStyle.Exclamation, "エラー")
                     Try
                         Me.pv_TvnSelectedNode.EndEdit(True)
                     Catch
@@ -345,17 +342,17 @@ Partial Public Class frmMain
 
             '過去の名前を変えたい場合
             '変更後のパス名をつくる
-            hiKeep.dateDate = (tf)
+            hiKeep.dateDate = (sDate)
             ' This takes the part of the path after the first backslash as the old set name. Mid
             ' is 1-based, so the start is IndexOf + 2. For the path "D\old", IndexOf is 1 and Mid
             ' starts at 3, giving "old".
-            sKousyu = Mid(sGetTpath, sGetTpath.IndexOf("\") + 2, Len(sGetTpath))
+            sOrgLabel = Mid(sGetTpath, sGetTpath.IndexOf("\") + 2, Len(sGetTpath))
             hiKeep.sSetName = sNewLabelMae
             Try
                 Me.pv_TvnSelectedNode.EndEdit(False)
             Catch
             End Try
-            Set_SetName(hiKeep, sKousyu, sPath_afterKeep)
+            Set_SetName(hiKeep, sOrgLabel, sErrMsg)
         Catch ex As Exception
             MessageBox.Show("frmMain:tvHistory_AfterLabelEdit：" & CStr(Err.Number) _
                      & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -389,33 +386,32 @@ Partial Public Class frmMain
     End Sub
     Private Sub conMenuTrVw_DeleteNode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles conMenuTrVw_DeleteNode.Click
         Try
-            ' 33 is OK/Cancel with a question icon, and 48 is an exclamation icon.
-            If MsgBoxResult.Cancel = MsgBox("指定した履歴を削除してよろしいですか？", 33, "確認") Then
+            If MsgBoxResult.Cancel = MsgBox("指定した履歴を削除してよろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "確認") Then
                 Exit Sub
             End If
             Dim i As Integer
             Dim j As Integer
             Dim nodes() As TreeNode
-            Dim sSetName As String
+            Dim sDate As String
             Dim nodeTemp As TreeNode
             Dim nodeSetName As TreeNode
             Dim sNodepath As String
-            Dim iDaimonNumber As Integer
-            Dim sNendoCode As String
+            Dim iNodeLevel As Integer
             Dim sDaimonNo As String
+            Dim sSetName As String
             Dim sRetMsg As String
             Dim sDelMsg As String
             sNodepath = Me.pv_TvnSelectedNode.FullPath
-            iDaimonNumber = GetNodeLevel(sNodepath)
-            If iDaimonNumber > 0 Then
-                ' sSetName holds the first path segment, which is the date node text for every
+            iNodeLevel = GetNodeLevel(sNodepath)
+            If iNodeLevel > 0 Then
+                ' sDate holds the first path segment, which is the date node text for every
                 ' level above 0.
-                sSetName = Mid(sNodepath, 1, sNodepath.IndexOf("\"))
+                sDate = Mid(sNodepath, 1, sNodepath.IndexOf("\"))
             Else
-                sSetName = sNodepath
+                sDate = sNodepath
             End If
 
-            If iDaimonNumber = 0 Then
+            If iNodeLevel = 0 Then
 
                 ' Storage is deleted first for every entry under each set. The tree nodes are
                 ' collected and removed only after the loop, because removing them while For Each
@@ -425,13 +421,13 @@ Partial Public Class frmMain
                     For Each nodeSetName In nodeTemp.Nodes ' 各セットのコレクション
                         i = i + 1
                         sNodepath = nodeSetName.FullPath
-                        sNendoCode = GetNodeItem(sNodepath, 2).Substring(0, 7)
-                        sDaimonNo = GetNodeItem(sNodepath, 1)
-                        sRetMsg = Del_TestLogIndex(sSetName, sNendoCode, sDaimonNo, sDelMsg)
+                        sDaimonNo = GetNodeItem(sNodepath, 2).Substring(0, 7)
+                        sSetName = GetNodeItem(sNodepath, 1)
+                        sRetMsg = Del_TestLogIndex(sDate, sDaimonNo, sSetName, sDelMsg)
                         ' Processing stops at the first failure. Entries deleted before that point
                         ' stay deleted, and the tree is not refreshed.
                         If sRetMsg <> "" Then
-                            MsgBox("履歴の削除に失敗しました。", 48, "エラー")
+                            MsgBox("履歴の削除に失敗しました。", MsgBoxStyle.Exclamation, "エラー")
                             Exit Sub
                         End If
                         ReDim Preserve nodes(i)
@@ -444,17 +440,17 @@ Partial Public Class frmMain
                     Next
 
                 Next
-            ElseIf iDaimonNumber = 1 Then
+            ElseIf iNodeLevel = 1 Then
 
                 i = -1
                 For Each nodeTemp In Me.pv_TvnSelectedNode.Nodes
                     i = i + 1
                     sNodepath = nodeTemp.FullPath
-                    sNendoCode = GetNodeItem(sNodepath, 2).Substring(0, 7)
-                    sDaimonNo = GetNodeItem(sNodepath, 1)
-                    sRetMsg = Del_TestLogIndex(sSetName, sNendoCode, sDaimonNo, sDelMsg)
+                    sDaimonNo = GetNodeItem(sNodepath, 2).Substring(0, 7)
+                    sSetName = GetNodeItem(sNodepath, 1)
+                    sRetMsg = Del_TestLogIndex(sDate, sDaimonNo, sSetName, sDelMsg)
                     If sRetMsg <> "" Then
-                        MsgBox("履歴の削除に失敗しました。", 48, "エラー")
+                        MsgBox("履歴の削除に失敗しました。", MsgBoxStyle.Exclamation, "エラー")
                         Exit Sub
                     End If
                     ReDim Preserve nodes(i)
@@ -465,13 +461,13 @@ Partial Public Class frmMain
                     nodes(j).Remove()
                 Next
 
-            ElseIf iDaimonNumber = 2 Then
-                sNendoCode = GetNodeItem(sNodepath, 2).Substring(0, 7)
-                sDaimonNo = GetNodeItem(sNodepath, 1)
+            ElseIf iNodeLevel = 2 Then
+                sDaimonNo = GetNodeItem(sNodepath, 2).Substring(0, 7)
+                sSetName = GetNodeItem(sNodepath, 1)
 
-                sRetMsg = Del_TestLogIndex(sSetName, sNendoCode, sDaimonNo, sDelMsg)
+                sRetMsg = Del_TestLogIndex(sDate, sDaimonNo, sSetName, sDelMsg)
                 If sRetMsg <> "" Then
-                    MsgBox("履歴の削除に失敗しました。", 48, "エラー")
+                    MsgBox("履歴の削除に失敗しました。", MsgBoxStyle.Exclamation, "エラー")
                     Exit Sub
                 End If
                 Me.pv_TvnSelectedNode.Remove()
@@ -479,7 +475,7 @@ Partial Public Class frmMain
             End If
             ' Deleting a whole date rebuilds the tree from storage. Other levels go through
             ' TreeViewReset.
-            If iDaimonNumber <> 0 Then
+            If iNodeLevel <> 0 Then
                 Call TreeViewReset()
             Else
                 Call SetHistoryTree()

@@ -17,12 +17,12 @@ Partial Public Class frmMain
         Dim sNodePath As String
         Dim iLevel As Integer
         Dim ds As DataSet
-        Dim dtResult As DataTable
+        Dim dtTray As DataTable
         Dim bSameItem As Boolean
         Dim crsBeforeCur As Cursor
 
         ds = CType(dgWel.DataSource, DataSet)
-        dtResult = ds.Tables(dgWel.DataMember) 'メイン表示用テーブル
+        dtTray = ds.Tables(dgWel.DataMember) 'テストトレイ用テーブル
         bSameItem = False
 
         crsBeforeCur = Cursor.Current
@@ -60,7 +60,7 @@ Partial Public Class frmMain
                                 ' dgWel, 25 in all. The same list appears in the single-item
                                 ' branch, so change both together.
                                 dgWel.SetDataBinding(Nothing, "")
-                                dtResult.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
+                                dtTray.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
                                 dgWel.SetDataBinding(ds, "t_Wel")
                             End With
                         ElseIf LBound(sFullPath) < UBound(sFullPath) Then
@@ -85,7 +85,7 @@ Partial Public Class frmMain
                     If CheckDoubleBooking(strctHis.sDaimonNo) Then
                         With strctHis
                             dgWel.SetDataBinding(Nothing, "")
-                            dtResult.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
+                            dtTray.Rows.Add(True, .sHenshu, .sKaitou, .sNendoCode, .sKousyuName, .sPrefName, .sDaigakumei, .sGakubuGakka, .sNitteiHoushiki, .iDaimonID, .sBunrui(0), .sBunrui(1), .sBunrui(2), .sBunrui(3), .sBunrui(4), .sBunrui(5), .sBunrui(6), .sBunrui(7), .sNannido, .sHoshiki, .sMemo, .sDaimonNo, .sNyushiInfo, .sFileID, .sFindItems)
                             dgWel.SetDataBinding(ds, "t_Wel")
                         End With
                     Else
@@ -422,70 +422,70 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnMoveFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveFirst.Click
-        Dim iSetColumn As Integer
+        Dim iSetRow As Integer
         Try
             Call DelFocus()
-            iSetColumn = GetSelectedLine_dbResult(Me.dgResult)
-            Me.dgResult.UnSelect(iSetColumn)
+            iSetRow = GetSelectedLine_dbResult(Me.dgResult)
+            Me.dgResult.UnSelect(iSetRow)
             ' Unlike Previous and Next, the First and Last buttons also mark the row as selected.
-            iSetColumn = 0
-            Me.dgResult.Select(iSetColumn)
-            Me.dgResult.CurrentRowIndex = iSetColumn
+            iSetRow = 0
+            Me.dgResult.Select(iSetRow)
+            Me.dgResult.CurrentRowIndex = iSetRow
         Catch ex As Exception
             MessageBox.Show("(btnMoveFirst_Click)エラー番号：" & CStr(Err.Number) & vbCrLf & Err.Description, "エラー")
         End Try
     End Sub
 
     Private Sub btnLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLast.Click
-        Dim iSetColumn As Integer
+        Dim iSetRow As Integer
         Dim ds As DataSet, dt As DataTable
         Try
             Call DelFocus()
             ds = CType(Me.dgResult.DataSource, DataSet)
             dt = ds.Tables(Me.dgResult.DataMember)
-            iSetColumn = GetSelectedLine_dbResult(Me.dgResult)
-            Me.dgResult.UnSelect(iSetColumn)
+            iSetRow = GetSelectedLine_dbResult(Me.dgResult)
+            Me.dgResult.UnSelect(iSetRow)
             ' On an empty table this is -1, and the resulting exception is reported by the catch.
-            iSetColumn = dt.Rows.Count - 1
-            Me.dgResult.Select(iSetColumn)
-            Me.dgResult.CurrentRowIndex = iSetColumn
+            iSetRow = dt.Rows.Count - 1
+            Me.dgResult.Select(iSetRow)
+            Me.dgResult.CurrentRowIndex = iSetRow
         Catch ex As Exception
             MessageBox.Show("(btnMoveFirst_Click)エラー番号：" & CStr(Err.Number) & vbCrLf & Err.Description, "エラー")
         End Try
     End Sub
 
     Private Sub btnMovePre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMovePre.Click
-        Dim iSetColumn As Integer
+        Dim iSetRow As Integer
         Try
             Call DelFocus()
-            iSetColumn = GetSelectedLine_dbResult(Me.dgResult)
-            Me.dgResult.UnSelect(iSetColumn)
-            iSetColumn = iSetColumn - 1
+            iSetRow = GetSelectedLine_dbResult(Me.dgResult)
+            Me.dgResult.UnSelect(iSetRow)
+            iSetRow = iSetRow - 1
             ' Previous stops on the first row.
-            If iSetColumn < 0 Then
-                iSetColumn = 0
+            If iSetRow < 0 Then
+                iSetRow = 0
             End If
-            Me.dgResult.CurrentRowIndex = iSetColumn
+            Me.dgResult.CurrentRowIndex = iSetRow
         Catch ex As Exception
             MessageBox.Show("(btnMoveFirst_Click)エラー番号：" & CStr(Err.Number) & vbCrLf & Err.Description, "エラー")
         End Try
     End Sub
 
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
-        Dim iSetColumn As Integer
+        Dim iSetRow As Integer
         Dim ds As DataSet, dt As DataTable
         Try
             Call DelFocus()
             ds = CType(Me.dgResult.DataSource, DataSet)
             dt = ds.Tables(Me.dgResult.DataMember)
-            iSetColumn = GetSelectedLine_dbResult(Me.dgResult)
-            Me.dgResult.UnSelect(iSetColumn)
-            iSetColumn = iSetColumn + 1
+            iSetRow = GetSelectedLine_dbResult(Me.dgResult)
+            Me.dgResult.UnSelect(iSetRow)
+            iSetRow = iSetRow + 1
             ' Next stops on the last row instead of wrapping around.
-            If iSetColumn >= dt.Rows.Count Then
-                iSetColumn = dt.Rows.Count - 1
+            If iSetRow >= dt.Rows.Count Then
+                iSetRow = dt.Rows.Count - 1
             End If
-            Me.dgResult.CurrentRowIndex = iSetColumn
+            Me.dgResult.CurrentRowIndex = iSetRow
         Catch ex As Exception
             MessageBox.Show("(btnMoveFirst_Click)エラー番号：" & CStr(Err.Number) & vbCrLf & Err.Description, "エラー")
         End Try

@@ -20,7 +20,7 @@ Partial Public Class frmDataRef
 	''' <summary>
 	''' 1 means read from CD-ROM, 2 continue, 3 cancel; it stays 0 until a button is pressed.
 	''' </summary>
-	Public pb_sResult As Integer = 0
+	Public pb_iResult As Integer = 0
 
 #Region "WindowsAPI関連"
 
@@ -50,7 +50,7 @@ Partial Public Class frmDataRef
 
 	Private Sub btnCDROM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCDROM.Click
 
-		pb_sResult = 1
+		pb_iResult = 1
 		' This must be set before Close, or Closing cancels it.
 		bFinished = True
 		Me.Close()
@@ -59,7 +59,7 @@ Partial Public Class frmDataRef
 
 	Private Sub btnContinue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnContinue.Click
 
-		pb_sResult = 2
+		pb_iResult = 2
 		bFinished = True
 		Me.Close()
 
@@ -67,7 +67,7 @@ Partial Public Class frmDataRef
 
 	Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
-		pb_sResult = 3
+		pb_iResult = 3
 		bFinished = True
 		Me.Close()
 

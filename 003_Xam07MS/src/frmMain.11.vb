@@ -99,11 +99,11 @@ Partial Public Class frmMain
                         End Try
 
                         ' 最終位置（見出しの前）
-                        Dim lngLastPos As Integer
-                        Dim lngFirstPos As Integer
+                        Dim iStartPos As Integer
+                        Dim iEndPos As Integer
 
                         ' Keep the start before the next Goto, because Goto moves the selection.
-                        lngLastPos = .Selection.Start
+                        iStartPos = .Selection.Start
 
                         'タイトルフォームの発行者候補の選択
                         Try
@@ -117,10 +117,10 @@ Partial Public Class frmMain
 
 
                         ' もう一つの位置（見出し）
-                        lngFirstPos = .Selection.Start
+                        iEndPos = .Selection.Start
 
                         'コピー
-                        .Selection.SetRange(lngLastPos, lngFirstPos)
+                        .Selection.SetRange(iStartPos, iEndPos)
                         ' This goes through the clipboard, so the copy must happen before the
                         ' source window closes. Any clipboard contents the user had are replaced.
                         .Selection.Copy()
@@ -150,7 +150,7 @@ Partial Public Class frmMain
                         .Selection.Goto(-1, , , pv_csBookMarkAnsA(iDaimonID - 1))
 
                         'ブックマークの開始位置を記録する。
-                        lngLastPos = .Selection.Start
+                        iStartPos = .Selection.Start
 
                         ' The answer range ends at the next answer bookmark, else at the "【解答】"
                         ' bookmark, else at the end of the source document.
@@ -165,11 +165,11 @@ Partial Public Class frmMain
                             End Try
                         End Try
 
-                        lngFirstPos = .Selection.Start
+                        iEndPos = .Selection.Start
 
 
                         'コピー
-                        .Selection.SetRange(lngLastPos, lngFirstPos)
+                        .Selection.SetRange(iStartPos, iEndPos)
                         .Selection.Copy()
 
                         '文書を閉じる

@@ -239,7 +239,7 @@ Partial Public Class frmMain
         Dim GsDataTable As DataTable
 
         Dim iCnt As Integer
-        Dim iClms As Integer
+        Dim iRowCount As Integer
 
         Dim GsStr As String
 
@@ -261,12 +261,12 @@ Partial Public Class frmMain
             GsAdapter.Fill(GsDataSet, "t_DataSet")
             GsDataTable = GsDataSet.Tables("t_DataSet")
 
-            iClms = GsDataTable.Rows.Count
+            iRowCount = GsDataTable.Rows.Count
 
             ' Keeps KeyIndex at 20 rows at most by deleting from the oldest end. With 23 rows, the
             ' rows at positions 0, 1 and 2 are deleted and 20 remain. With 20 or fewer rows,
             ' nothing is deleted.
-            If iClms > 20 Then
+            If iRowCount > 20 Then
                 iCnt = 0
                 Do
 
@@ -280,10 +280,10 @@ Partial Public Class frmMain
                     GsCommand.Parameters.AddWithValue("?", GsDataRow(0))
                     GsCommand.ExecuteNonQuery()
 
-                    iClms = iClms - 1
+                    iRowCount = iRowCount - 1
                     iCnt = iCnt + 1
 
-                Loop While iClms > 20
+                Loop While iRowCount > 20
 
             End If
 
@@ -314,7 +314,7 @@ Partial Public Class frmMain
         Dim GsDataRow As DataRow
 
         Dim iCnt As Integer
-        Dim iClms As Integer
+        Dim iRowCount As Integer
 
         Try
 
@@ -342,13 +342,13 @@ Partial Public Class frmMain
             GsAdapter.Fill(GsDataSet, "t_KeyWord")
             GsDataTable = GsDataSet.Tables("t_KeyWord")
 
-            iClms = GsDataTable.Rows.Count
+            iRowCount = GsDataTable.Rows.Count
 
             ' Cleared before the row count is checked, so an empty table leaves an empty list.
             cboFreeWord.Items.Clear()
 
-            If iClms > 0 Then
-                For iCnt = 0 To iClms - 1
+            If iRowCount > 0 Then
+                For iCnt = 0 To iRowCount - 1
 
                     GsDataRow = GsDataTable.Rows(iCnt)
 
@@ -404,7 +404,7 @@ Partial Public Class frmMain
         Call PlaySound("Click4.wav")
 
         ' A filter whose label is already in the search tree is not applied again. The check runs
-        ' before any query or sound.
+        ' before any query.
         If IsExistSearchTree(">" & sJKMsg) Then
             Exit Sub
         End If

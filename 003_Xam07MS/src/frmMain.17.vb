@@ -566,11 +566,11 @@ Partial Public Class frmMain
         Try
             Dim ds As DataSet
             Dim dt As DataTable
-            Dim sngHight1 As Integer = 68
-            Dim sngHight2 As Integer = 51
-            Dim iRow As Integer
-            Dim iGap As Integer = 4
+            Dim iTallHeight As Integer = 68
+            Dim iShortHeight As Integer = 51
             Dim iCol As Integer
+            Dim iGap As Integer = 4
+            Dim iTotalWidth As Integer
             With grdSearchTree
                 Try
                     ds = CType(.DataSource, DataSet)
@@ -582,17 +582,17 @@ Partial Public Class frmMain
                 If ds Is Nothing Then
                     Exit Sub
                 End If
-                iCol = 0
+                iTotalWidth = 0
                 ' Hidden columns have width 0, so this sum counts only the visible path.
-                For iRow = LBound(pv_sSTColumn) To UBound(pv_sSTColumn)
-                    iCol += .TableStyles(0).GridColumnStyles("" & iRow).Width
+                For iCol = LBound(pv_sSTColumn) To UBound(pv_sSTColumn)
+                    iTotalWidth += .TableStyles(0).GridColumnStyles("" & iCol).Width
                 Next
                 ' If the visible columns plus a 4-pixel gap are wider than the grid, the panel
                 ' uses the taller height of 68, otherwise 51.
-                If .Bounds.Width < iCol + iGap Then
-                    PanelSearchTreeBase.Height = sngHight1
+                If .Bounds.Width < iTotalWidth + iGap Then
+                    PanelSearchTreeBase.Height = iTallHeight
                 Else
-                    PanelSearchTreeBase.Height = sngHight2
+                    PanelSearchTreeBase.Height = iShortHeight
                 End If
             End With
         Catch ex As Exception
@@ -649,7 +649,6 @@ Partial Public Class frmMain
             With grdSearchTree
                 g = .CreateGraphics
                 For iCol = LBound(pv_sSTColumn) To UBound(pv_sSTColumn)
-                    'get data from the grid
                     If iCol > iItemIndex Then
                         ' A column after the selected position gets width 0 and is hidden, not
                         ' removed. Its entry stays in pv_sSTColumn, so a later call with a larger

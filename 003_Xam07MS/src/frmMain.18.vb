@@ -39,7 +39,6 @@ Partial Public Class frmMain
         '　タブのアクティブ設定
         Me.ActiveControl = txtDummy
 
-        Dim iRecCnt As Integer     '読込件数
         '　砂時計カーソル
         Dim oldCursor As System.Windows.Forms.Cursor
         oldCursor = System.Windows.Forms.Cursor.Current
@@ -83,7 +82,7 @@ Partial Public Class frmMain
 
             ' Unlike the Back, Forward and tree-click paths, no message is shown here when the
             ' reload returns zero rows.
-            iRecCnt = GetRecords(dgResult)            '　レコードの取得
+            GetRecords(dgResult)            '　レコードの取得
             System.Windows.Forms.Application.DoEvents()
 
             ShowRecords()
@@ -112,8 +111,8 @@ Partial Public Class frmMain
     Private Sub grdSearchTree_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdSearchTree.Resize
         Try
 
-            Dim objPicBox As Drawing.Graphics   'ドローイング
-            objPicBox = grdSearchTree.CreateGraphics()
+            Dim objGraphics As Drawing.Graphics   'ドローイング
+            objGraphics = grdSearchTree.CreateGraphics()
             Dim strLen As SizeF                 '文字列オブジェクト
             Dim i As Integer                    'ループカウンタ
             '非表示の検索ツリーはゼロスケール
@@ -131,7 +130,7 @@ Partial Public Class frmMain
                     ' get widths and column 2 onward stays 0.
                     If i <= pb_iSearchTreeIndex Then
                         '　文字列幅　＝　文字列　＋　マージン(5)
-                        strLen = objPicBox.MeasureString(pv_sSTColumn(i), grdSearchTree.HeaderFont)
+                        strLen = objGraphics.MeasureString(pv_sSTColumn(i), grdSearchTree.HeaderFont)
                         ' Width is the measured caption width plus a 5 pixel margin. A caption
                         ' measuring 42.3 gives CInt(47.3) = 47.
                         grdSearchTree.TableStyles(0).GridColumnStyles(CStr(i)).Width = CInt(strLen.Width + 5)
@@ -140,7 +139,7 @@ Partial Public Class frmMain
                         .TableStyles(0).GridColumnStyles(CStr(i)).Width = 0
                     End If
                 Next i
-                objPicBox.Dispose()
+                objGraphics.Dispose()
 
             End With
         Catch oExcept As Exception

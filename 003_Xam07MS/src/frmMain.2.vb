@@ -82,8 +82,8 @@ Partial Public Class frmMain
                 Dim oDataRef As New frmDataRef
                 oDataRef.pb_sCDROM = "Xam2007 " & strctMySubject.sSubjectNameJP & " " & CStr(2000 + iYear) & "年度"
                 oDataRef.ShowDialog()
-                If oDataRef.pb_sResult = 3 Then Return False
-                If oDataRef.pb_sResult = 2 Then Exit Do
+                If oDataRef.pb_iResult = 3 Then Return False
+                If oDataRef.pb_iResult = 2 Then Exit Do
             Loop
         Next
         Return True

@@ -15,7 +15,7 @@ Partial Public Class frmMain
 		Dim iLoop As Integer
 		Dim vApp As Object
 		Dim iCount As Integer
-		Dim strTemp As String
+		Dim sExt As String
 		Dim strDaimonNo As String
 		Dim sFiles() As String
 		Dim sFileName As String
@@ -28,11 +28,11 @@ Partial Public Class frmMain
 		DispWpFile_C = False
         If mdlCommon.strctMySubject.sInitWpApp.ToLower = "word" Then
             sStyle = "\Word\"
-            strTemp = ".DOC"
+            sExt = ".DOC"
             sTemplate = mdlCommon.strctMySubject.sInitTempDir & sStyle & "B5縦-無地.dot"
         Else
             sStyle = "\Ichitaro\"
-            strTemp = ".JTD"
+            sExt = ".JTD"
             sTemplate = mdlCommon.strctMySubject.sInitTempDir & sStyle & "B5縦-無地.jtt"
         End If
         If Dir(sTemplate) = "" And bExistCheck = False Then
@@ -40,7 +40,7 @@ Partial Public Class frmMain
             Exit Function
         End If
         If bExistCheck Then
-            sFileName = mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & sDaimonNo & strTemp
+            sFileName = mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & sDaimonNo & sExt
             If Dir(sFileName) = "" Then
                 DispWpFile_C = False
             Else
@@ -51,7 +51,7 @@ Partial Public Class frmMain
 
         strDaimonNo = sDaimonNo.Substring(0, 6)
 		
-		sFileName = mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & strDaimonNo & "*" & strTemp
+		sFileName = mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & strDaimonNo & "*" & sExt
 		
 		iCount = 0
 		ReDim sFiles(iCount)
@@ -79,7 +79,7 @@ Partial Public Class frmMain
 
                     For iLoop = 0 To iCount - 1
                         .Documents.Open(mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & sFiles(iLoop))
-                        .Selection.Goto(-1, , , mdlCommon.pv_csBookMard_2004(0))
+                        .Selection.Goto(-1, , , mdlCommon.pv_csBookMark_2004(0))
                         iStart = .Selection.Start
                         .Selection.EndKey(6)
                         iEnd = .Selection.Start
@@ -109,7 +109,7 @@ Partial Public Class frmMain
                     .TaroLibrary.Delete()
                     For iLoop = 0 To iCount - 1
                         .Documents.Open(mdlCommon.strctMySubject.sDataDir(iYear - 2000) & sStyle & sDaimonNo.Substring(0, 4) & "\" & sFiles(iLoop), , , , , , , 3)
-                        .TaroLibrary.JumpBookmark(mdlCommon.pv_csBookMard_2004(0))
+                        .TaroLibrary.JumpBookmark(mdlCommon.pv_csBookMark_2004(0))
                         .TaroLibrary.RangeMode = 2 '①1行選択モードのオン（枠内選択）
                         .TaroLibrary.RangeStart() '②選択開始
                         .TaroLibrary.JumpEnd() '③カーソルをキーの最終要素に移動
@@ -135,12 +135,12 @@ Partial Public Class frmMain
 	
 	Private Function DispTxtFile(ByRef DataGrid As DataGrid, Optional ByVal bExistCheck As Boolean = False) As Boolean
 		Dim iCurrentLine As Integer
-		Dim sDirExe As String
+		Dim sYearFolder As String
 		Dim sFileName As String
 		Dim strTemp As String
 		Dim sVol As String
 		Dim sSubDir As String = "\TXT\"
-		Dim ex As String = ".TXT"
+		Dim sExt As String = ".TXT"
 		'操作--------------------------------------------------------------------
 		DispTxtFile = True
 		Try
@@ -149,9 +149,9 @@ Partial Public Class frmMain
 			sVol = mdlCommon.GetStringFromDataGrid(DataGrid, iCurrentLine, 21).Substring(0, 4)
 			
 			Me.Cursor = Cursors.WaitCursor
-			sDirExe = mdlCommon.strctMySubject.sDataDir(mdlCommon.GetYearByFileName(strTemp) - 2000)
+			sYearFolder = mdlCommon.strctMySubject.sDataDir(mdlCommon.GetYearByFileName(strTemp) - 2000)
 			
-			sFileName = sDirExe & sSubDir & sVol & "\" & strTemp & ex
+			sFileName = sYearFolder & sSubDir & sVol & "\" & strTemp & sExt
 			
 			If Dir(sFileName) = "" Then
 				Me.Cursor = Cursors.Default

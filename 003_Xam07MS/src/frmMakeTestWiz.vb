@@ -135,7 +135,7 @@ Public Class frmMakeTestWiz
 
             '１問ずつ問い合わせ
             If LCase(strctMySubject.sTestMakeOption) = "manual" Then
-                If MsgBoxResult.No = MsgBox(CStr(i + 1) & "問目（" & sDaimonNo & "）をテストに入れますか？", 36, MSGTTL_ASK) Then
+                If MsgBoxResult.No = MsgBox(CStr(i + 1) & "問目（" & sDaimonNo & "）をテストに入れますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, MSGTTL_ASK) Then
                     pv_sFiles(i) = ""
                 End If
             End If
@@ -183,11 +183,11 @@ Public Class frmMakeTestWiz
             'コピーする範囲のブックマーク（Nothing は無し：ジャンプが失敗して次の候補か文末へ）
             If GetYearByFileName(pb_sTblLinkData(i, 20)) >= 2004 Then
                 If bAnswer Then
-                    sStart = pv_csBookMard_2004(1)
+                    sStart = pv_csBookMark_2004(1)
                     sEnd1 = Nothing
                 Else
-                    sStart = pv_csBookMard_2004(0)
-                    sEnd1 = pv_csBookMard_2004(1)
+                    sStart = pv_csBookMark_2004(0)
+                    sEnd1 = pv_csBookMark_2004(1)
                 End If
                 sEnd2 = Nothing
             Else
@@ -202,7 +202,7 @@ Public Class frmMakeTestWiz
                 If bAnswer Then
                     sStart = sAnsMark(pv_iDaimonIDs(i) - 1)
                     sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sAnsMark), sAnsMark(pv_iDaimonIDs(i)), Nothing)
-                    sEnd2 = pv_csBookMard_2004(1)
+                    sEnd2 = pv_csBookMark_2004(1)
                 Else
                     sStart = sDocMark(pv_iDaimonIDs(i) - 1)
                     sEnd1 = If(pv_iDaimonIDs(i) <= UBound(sDocMark), sDocMark(pv_iDaimonIDs(i)), Nothing)
@@ -250,8 +250,8 @@ Public Class frmMakeTestWiz
     ''' </summary>
     Private Function CopyPartWord(ByVal objWord As Object, ByVal sFile As String, ByVal sStart As String, _
                                   ByVal sEnd1 As String, ByVal sEnd2 As String, ByVal sHead As String) As Boolean
-        Dim lngLastPos As Integer
-        Dim lngFirstPos As Integer
+        Dim iStartPos As Integer
+        Dim iEndPos As Integer
 
         With objWord
             .Documents.Open(sFile)
@@ -262,7 +262,7 @@ Public Class frmMakeTestWiz
                 MessageBox.Show(pb_csMsg_16 & vbCrLf & "ファイル名：" & sFile & "　" & sStart, MSGTTL_ERR, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             End Try
-            lngLastPos = .Selection.Start
+            iStartPos = .Selection.Start
 
             Try
                 .Selection.Goto(-1, , , sEnd1)
@@ -273,10 +273,10 @@ Public Class frmMakeTestWiz
                     .Selection.EndKey(6)
                 End Try
             End Try
-            lngFirstPos = .Selection.Start
+            iEndPos = .Selection.Start
 
             'コピー
-            .Selection.SetRange(lngLastPos, lngFirstPos)
+            .Selection.SetRange(iStartPos, iEndPos)
             .Selection.Copy()
 
             '文書を閉じる

@@ -63,7 +63,7 @@ Partial Module mdlCommon
     Public pv_csBookMarkAnsA() As String = {"【解答１】", "【解答２】", "【解答３】", "【解答４】", "【解答５】", "【解答６】", "【解答７】", "【解答８】", "【解答９】", "【解答１０】", "【解答１１】", "【解答１２】", "【解答１３】", "【解答１４】", "【解答１５】", "【解答１６】", "【解答１７】", "【解答１８】", "【解答１９】", "【解答２０】"}
     Public pv_csBookMarkDocJ() As String = {"【一】", "【二】", "【三】", "【四】", "【五】", "【六】", "【七】", "【八】", "【九】", "【十】", "【十一】", "【十二】", "【十三】", "【十四】", "【十五】", "【十六】", "【十七】", "【十八】", "【十九】", "【二十】"}
     Public pv_csBookMarkAnsJ() As String = {"【解答一】", "【解答二】", "【解答三】", "【解答四】", "【解答五】", "【解答六】", "【解答七】", "【解答八】", "【解答九】", "【解答十】", "【解答十一】", "【解答十二】", "【解答十三】", "【解答十四】", "【解答十五】", "【解答十六】", "【解答十七】", "【解答十八】", "【解答十九】", "【解答二十】"}
-    Public pv_csBookMard_2004() As String = {"【問題】", "【解答】"}
+    Public pv_csBookMark_2004() As String = {"【問題】", "【解答】"}
 
 
     Public pb_bAutoUpdate As Boolean = True
@@ -400,7 +400,7 @@ Partial Module mdlCommon
     '''    Create    2005/08/12
     ''' </history>
     Public Sub InitSQL()
-        Dim intSeq As Boolean = False 'OR条件をつける必要があるか判別
+        Dim bYearWritten As Boolean = False 'OR条件をつける必要があるか判別
 
         ' Starts the search history afresh at -1. The WHERE part is also replaced below, so
         ' every condition added by earlier MakeJoken calls is dropped.
@@ -448,44 +448,44 @@ Partial Module mdlCommon
             pb_sSQLstringWhere = "("
             If strctMySubject.b2000 Then
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2000 "
-                ' intSeq records whether a year was already written, so "or" goes only between
+                ' bYearWritten records whether a year was already written, so "or" goes only between
                 ' terms.
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2001 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2001 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2002 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2002 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2003 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2003 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2004 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2004 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2005 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2005 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2006 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2006 "
-                intSeq = True
+                bYearWritten = True
             End If
             If strctMySubject.b2007 Then
-                If intSeq Then pb_sSQLstringWhere &= " or "
+                If bYearWritten Then pb_sSQLstringWhere &= " or "
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2007 "
-                intSeq = True
+                bYearWritten = True
             End If
             pb_sSQLstringWhere &= ")"
         Else

@@ -17,8 +17,7 @@ Partial Class frmOption
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        Dim e As IntPtr = GetSystemMenu(Me.Handle, 0)
-        RemoveMenu(e, SC_CLOSE, MF_BYCOMMAND)
+        RemoveMenu(GetSystemMenu(Me.Handle, 0), SC_CLOSE, MF_BYCOMMAND)
     End Sub
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。

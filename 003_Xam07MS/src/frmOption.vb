@@ -104,7 +104,7 @@ Partial Public Class frmOption
 					' Exit Sub leaves bFinished False, so the dialog stays open on the data tab
 					' with the failing box focused. Checking stops at the first failing year,
 					' working from 2007 down.
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2007.Focus()
 					Exit Sub
@@ -168,7 +168,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Or 1 < iDirCountVoice Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2006.Focus()
 					Exit Sub
@@ -232,7 +232,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Or 1 < iDirCountVoice Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2005.Focus()
 					Exit Sub
@@ -290,7 +290,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2004.Focus()
 					Exit Sub
@@ -345,7 +345,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2003.Focus()
 					Exit Sub
@@ -401,7 +401,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2002.Focus()
 					Exit Sub
@@ -457,7 +457,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2001.Focus()
 					Exit Sub
@@ -513,7 +513,7 @@ Partial Public Class frmOption
 				   1 < iDirCountIchitaro Then
 
 				Else
-					MsgBox("設定したデータフォルダは存在しません。", 48, "エラー")
+					MsgBox("設定したデータフォルダは存在しません。", MsgBoxStyle.Exclamation, "エラー")
 					TabControl1.SelectedIndex = 0
 					txtDir2000.Focus()
 					Exit Sub
@@ -538,7 +538,7 @@ Partial Public Class frmOption
 		   chk2001.Checked = False And _
 		   chk2000.Checked = False Then
 			MsgBox("検索対象とする年度が選択されていません。" & vbCrLf & _
-				   "いずれかの年度にチェックを入れてください。", 48, "エラー")
+				   "いずれかの年度にチェックを入れてください。", MsgBoxStyle.Exclamation, "エラー")
 			' Switch to the tab holding the year checkboxes so the user sees what is missing.
 			TabControl1.SelectedIndex = 1
 			Exit Sub
@@ -554,7 +554,7 @@ Partial Public Class frmOption
 			   chkUpdateFileTXT.Checked = False And _
 			   chkUpdateFileTXT0.Checked = False Then
 				MsgBox("Webアップデート対象とするファイルが選択されていません。" & vbCrLf & _
-					   "いずれかのファイルにチェックを入れてください。", 48, "エラー")
+					   "いずれかのファイルにチェックを入れてください。", MsgBoxStyle.Exclamation, "エラー")
 				TabControl1.SelectedIndex = 4
 				Exit Sub
 			End If

@@ -7,7 +7,6 @@ Partial Module mdlCommon
 
 #Region "変数"
 
-    '履歴リスト用の配列
 
 #End Region
 

@@ -15,20 +15,20 @@ Partial Module mdlCommon
 
         Dim iData As Integer
         Dim WorkString1 As String
-        Dim WorkString3 As String
-        Dim WorkString4 As String
+        Dim sErrMsg As String
+        Dim sRet As String
         Dim FS As FileStream
         Dim SW As StreamWriter
 
         Try
-            WorkString3 = ""
-            WorkString4 = GetAllHistory(arrSearchHistoryData, WorkString3)
-            If WorkString4 <> "" Then
+            sErrMsg = ""
+            sRet = GetAllHistory(arrSearchHistoryData, sErrMsg)
+            If sRet <> "" Then
                 ' On failure the result is "code:message", with the code from GetAllHistory first.
-                WorkString3 = WorkString4 & ":" & WorkString3
+                sErrMsg = sRet & ":" & sErrMsg
 
                 '処理結果の履歴を代入
-                Export_His_CSV = WorkString3
+                Export_His_CSV = sErrMsg
                 Exit Function
 
             End If
@@ -89,13 +89,13 @@ Partial Module mdlCommon
             SW.Close()
             FS.Close()
 
-            Export_His_CSV = WorkString3
+            Export_His_CSV = sErrMsg
 
         Catch TestLogIndexExportException As Exception
 
             If Not SW Is Nothing Then SW.Close()
-            WorkString3 = Err.Number & ":" & Err.Description
-            Export_His_CSV = WorkString3
+            sErrMsg = Err.Number & ":" & Err.Description
+            Export_His_CSV = sErrMsg
         End Try
 
     End Function
@@ -236,7 +236,7 @@ Partial Module mdlCommon
             '処理結果の履歴を代入
             Inport_His_CSV = sErrMsg
 
-        Catch TestLogIndexExportException As Exception
+        Catch TestLogIndexImportException As Exception
             oStrm.close()
             sErrMsg = Err.Number & ":" & Err.Description
 
@@ -368,7 +368,7 @@ Partial Module mdlCommon
 
             Return strHistory
 
-        Catch esyosa As Exception
+        Catch ex As Exception
             ' A row that cannot be read is shown and thrown on, so the caller stores no partial
             ' record and ends the import with the error.
             Call MsgBox("エラー：" & Err.Number & vbCrLf & Err.Description)
@@ -397,25 +397,25 @@ Partial Module mdlCommon
     ''' <remarks></remarks>
     Public Function ChkCSVFormat(ByVal sTitle As String) As Integer
 
-        Dim hoge As Integer
-        Dim hoge1 As Integer
+        Dim iCommaCount As Integer
+        Dim iCommaPos As Integer
 
-        hoge = 0
+        iCommaCount = 0
 
-        hoge1 = 0
+        iCommaPos = 0
         Do While True
             ' The search starts at index 1, so a comma at index 0 is not counted. An empty file
             ' gives Nothing here, which throws.
-            hoge1 = sTitle.IndexOf(",", hoge1 + 1)
-            If hoge1 = -1 Then
+            iCommaPos = sTitle.IndexOf(",", iCommaPos + 1)
+            If iCommaPos = -1 Then
                 Exit Do
             End If
 
-            hoge += 1
+            iCommaCount += 1
         Loop
         ' More than 10 commas means the 15-column layout. Any header with 10 or fewer is treated
         ' as the older 11-column layout.
-        If hoge > 10 Then
+        If iCommaCount > 10 Then
             ChkCSVFormat = 2004
         Else
             ChkCSVFormat = 2003
@@ -434,7 +434,6 @@ Partial Module mdlCommon
         Dim sdsCounter As DataSet
         Dim sdrowCount As DataRow
         Dim sdtbCount As DataTable
-        Dim iRowNum As Integer
         Dim sSQL As String
         Dim sAdapter As OleDbDataAdapter
 
@@ -459,7 +458,6 @@ Partial Module mdlCommon
 
             sdtbCount = sdsCounter.Tables(DT_MAININDEX)
 
-            iRowNum = sdtbCount.Rows.Count
 
             '1行目
             Try
@@ -503,7 +501,6 @@ Partial Module mdlCommon
         Dim sdsCounter As DataSet
         Dim sdrowCount As DataRow
         Dim sdtbCount As DataTable
-        Dim iRowNum As Integer
         Dim sSQL As String
         Dim sAdapter As OleDbDataAdapter
 
@@ -526,7 +523,6 @@ Partial Module mdlCommon
 
             sdtbCount = sdsCounter.Tables(DT_MAININDEX)
 
-            iRowNum = sdtbCount.Rows.Count
 
             '1行目
             Try
@@ -660,7 +656,7 @@ Partial Module mdlCommon
             'レジストリの読み込み
             Call ReadRegistry()
 
-        Catch Init_ComboBoxException As Exception
+        Catch ex As Exception
         End Try
 
     End Sub

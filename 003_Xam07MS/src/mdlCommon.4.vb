@@ -254,7 +254,7 @@ Partial Module mdlCommon
                             ' old value and the save is marked failed. The other years are still
                             ' checked and written after this.
                             Call MessageBox.Show("設定したデータフォルダは存在しません。(2007年度)", MSGTTL_ERR)
-                            ' This is the only outcome in this method that sets the flag to False.
+                            ' A refused folder sets the flag to False, as an error does in the Catch.
                             ' Later years can still write their own values after it.
                             pb_bConfigWriteSuccess = False
                         Else
@@ -926,8 +926,8 @@ Partial Module mdlCommon
 
                 'アプリケーション操作オブジェクト作成
                 Try
-                    ' This only checks that Word can be started. WpApp was already set to Word
-                    ' above, so the choice is saved even when the warning appears.
+                    ' This only checks that Word can be started. sBuffer already holds Word and is
+                    ' written to WpApp below, so the choice is saved even when the warning appears.
                     objWordApp = CreateObject("Word.Application")
                 Catch ex As Exception
                     Call MessageBox.Show("MS-Wordが正常にインストールされていません。", _

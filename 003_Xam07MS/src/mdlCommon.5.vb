@@ -16,7 +16,6 @@ Partial Module mdlCommon
     Private Const pv_csHKEY_LOCAL_MACHINE As String = "HKEY_LOCAL_MACHINE"
 
 
-    '現在選択している科目の情報
 
     '指定されたレジストリキーに値をセット
     Private Sub SetRegValue(ByVal sRootKey As String, ByVal sKey As String, ByVal sName As String, ByVal sValue As String)

@@ -25,7 +25,7 @@ Partial Module mdlCommon
         Dim iMondaiNo As Integer        '問題番号
         Dim sFindItems As String        '検索項目整理Ｖｅｒ2
         Dim sDaimonNo As String         '大問番号
-        Dim sKousyuName As String       '講習会タイトル
+        Dim sKousyuName As String       '校種
         Dim sPrefName As String         '都道府県
         Dim sSetName As String          'セット名
         Dim sBunrui() As String         '問題分類

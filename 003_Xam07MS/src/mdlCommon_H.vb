@@ -212,7 +212,7 @@ Partial Module mdlCommon
       sGetInfo = GetRegValue(pv_csHKEY_CURRENT_USER, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "TestOutputInfo")
       strctMySubject.sTestOutPutInfo = CStr(sGetInfo)
 
-      'WpApp フォルダのフルパス
+      'WpApp ワープロソフトの種類（Word / Ichitaro）
       sGetInfo = GetRegValue(pv_csHKEY_CURRENT_USER, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "WpApp")
       strctMySubject.sInitWpApp = CStr(sGetInfo)
       sGetInfo = GetRegValue(pv_csHKEY_CURRENT_USER, pv_csRegPath & "\" & strctMySubject.sSubjectNameEN, "WebUpdateMode")

@@ -20,8 +20,6 @@ Public Class frmMenu
     'レジストリキー情報
     Dim pv_ciSubjectNum As Integer = 12
 
-    Friend ctrlSubject() As Control
-
     Const pv_csRegPath As String = "SOFTWARE\LANRILOR\XAM2007"
     Const pv_csYear As String = "07"
     Const pv_csHKEY_CURRENT_USER As String = "HKEY_CURRENT_USER"

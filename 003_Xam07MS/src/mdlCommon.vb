@@ -448,8 +448,8 @@ Partial Module mdlCommon
             pb_sSQLstringWhere = "("
             If strctMySubject.b2000 Then
                 pb_sSQLstringWhere &= " MainIndex.NendoCode = 2000 "
-                ' bYearWritten records whether a year was already written, so "or" goes only between
-                ' terms.
+                ' bYearWritten records whether a year was already written, so "or" goes only
+                ' between terms.
                 bYearWritten = True
             End If
             If strctMySubject.b2001 Then
